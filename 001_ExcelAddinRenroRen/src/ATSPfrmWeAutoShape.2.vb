@@ -109,7 +109,7 @@ Partial Public Class ATSPfrmWeAutoShape
         ' succeeds. Otherwise any existing whiteboard file is left as it was.
         Dim cryptor3DES As evnobex.ICryptor = New evnobex.welleTra3DES(m_sPassword, 192, 64, m_sSalt)
         cryptor3DES.Encrypt(content)
-        If cryptor3DES.Result.Code = evnobex.evnobexResult.Results.Normal Then
+        If cryptor3DES.Result.Code = evnobex.evnobexReturns.CODE_SUCCESS Then
             Try
                 ' Append is False, so the file is overwritten. Write errors are ignored so that
                 ' closing still goes on.
@@ -171,7 +171,7 @@ Partial Public Class ATSPfrmWeAutoShape
         p_SysSettings = New evnobex.evnobexSettings(m_sSysSettingsFile)
         Dim WeAutoShapeInfo As String = p_SysSettings.GetValue("Products")
 
-        If oActivation.DecryptSettingData(WeAutoShapeInfo, m_sPassword, m_sSalt).Code = evnobex.evnobexResult.Results.Normal Then
+        If oActivation.DecryptSettingData(WeAutoShapeInfo, m_sPassword, m_sSalt).Code = evnobex.evnobexReturns.CODE_SUCCESS Then
 
             ' Activate
             Dim sOSVolumeSerial As String = oActivation.GetOSVolumeSerial()
@@ -222,7 +222,7 @@ Partial Public Class ATSPfrmWeAutoShape
         If Not IO.File.Exists(fontFile) Then
             Dim myFont As New evnobex.fendaNix
             myFont.Save(fontFile)
-            If myFont.Result.Code <> evnobex.evnobexResult.Results.Normal Then
+            If myFont.Result.Code <> evnobex.evnobexReturns.CODE_SUCCESS Then
                 MsgBox(myFont.Result.ErrorMessage, MsgBoxStyle.Critical, "初期化")
                 Application.Exit()
                 Exit Sub

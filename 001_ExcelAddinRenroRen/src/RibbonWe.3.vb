@@ -78,7 +78,7 @@ Partial Public Class RibbonWe
         ' The tools turn on only when the record decrypts, its volume serial matches this machine,
         ' its product key is non-empty, the registry flag is 0 or 1 and the expiry date is today
         ' or later.
-        If cActivate.DecryptSettingData(sEncrypt, m_sPassword, m_sSalt).Code = evnobex.evnobexReturnCode.NORMAL Then
+        If cActivate.DecryptSettingData(sEncrypt, m_sPassword, m_sSalt).Code = evnobex.evnobexReturns.CODE_SUCCESS Then
             Dim sOsSerialVolume As String
             sOsSerialVolume = cActivate.GetOSVolumeSerial
             m_dExpiredDate = cActivate.dSettingExpiredDate

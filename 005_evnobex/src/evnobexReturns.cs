@@ -9,6 +9,15 @@ namespace evnobex
     /// </summary>
     public class evnobexReturns
     {
+        // The Code of a call that went well; any other Code is a failure.
+        public const int CODE_SUCCESS = 0;
+
+        public enum evnobexResults
+        {
+            Success = CODE_SUCCESS,
+            GeneralFailure = 1
+        }
+
         private int m_Code;
         private List<string> m_ErrorMessages;
         private List<object> m_Values;

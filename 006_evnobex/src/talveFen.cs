@@ -1,5 +1,4 @@
 using System;
-using evnobexInterface;
 using System.Windows.Forms;
 namespace evnobex
 {

@@ -136,9 +136,8 @@ namespace evnobex
             try
             {
                 // This changes the user agent for the whole urlmon session in this process, not
-                // just for this object's requests. The length passed is taken from the stored
-                // default agent string, not from the argument.
-                UrlMkSetSessionOption(URLMON_OPTION_USERAGENT, sUserAgent, m_sUserAgent.Length, 0);
+                // just for this object's requests. The length passed is taken from the argument.
+                UrlMkSetSessionOption(URLMON_OPTION_USERAGENT, sUserAgent, sUserAgent.Length, 0);
             }
             catch (Exception ex)
             {

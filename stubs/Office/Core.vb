@@ -1,0 +1,2 @@
+Namespace Microsoft.Office.Core
+End Namespace
