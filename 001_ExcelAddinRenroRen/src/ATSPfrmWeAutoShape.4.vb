@@ -5,9 +5,6 @@ Imports evnobex
 Partial Public Class ATSPfrmWeAutoShape
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>製品アクティベーションプロダクトキー（試用）</summary>
-    Private Const SETTINGS_TRIAL_PRODUCT_KEY As String = "YOUR_TRIAL_PRODUCT_KEY"
-
     ''' <summary>製品アクティベーションレジストリキー</summary>
     Private Const REGISTRY_ACTIVATE_KEY As String = "SOFTWARE\WeOffice\Excel"
     ''' <summary>製品アクティベーションレジストリ値</summary>

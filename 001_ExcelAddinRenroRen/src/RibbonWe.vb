@@ -28,28 +28,6 @@ Partial Public Class RibbonWe
 
     Const SETTINGS_ENCRYPT_KEY As String = "<SETTINGS_ENCRYPT_KEY>"
     Const SETTINGS_ENCRYPT_SALT As String = "<SETTINGS_ENCRYPT_SALT>"
-    ''' <summary>
-    ''' One literal split over several lines; the pieces must join with no added spaces or line
-    ''' breaks, since any extra character changes the encrypted text.
-    ''' </summary>
-    Const SETTINGS_ENCRYPTED_PRODUCT_XML As String = _
-        "" & _
-        "tfnkXb7ZRuxGQp4lPRWLbD5vjoIStlBwj+W1DFuuIYjBApOpG3VbS8rd3AJhoLL" & _
-        "1v6UNUCYj1UQJZLtF0tHUBfpoNIt5OfUJ8ZvZmaAKVKNznAtaeULGGg8ga9R83" & _
-        "WBJ8mxVSzFBThmAw9MTOB7tATjSz3jZW6bDoyCH8+kNYmwDXau5DbM4Sh/CK5p" & _
-        "Tzaon2qyN+x3cIBYrmGVtuE6AH+vdo5GPa+UuFyI1KkdhriXyLRvojdeRIi07D" & _
-        "uHn1PeQzEn9iRdYb5LPwgOM2Tttq8vkq7sQuSGkQDnP3eo2CA5Xxcd8RVaTEuT" & _
-        "xbGzu7ZpaG7fqnLupJAe6Q+Kp7d5yNNKrHIQbFG9tjJThtdflc6jaEGV+YGr5D" & _
-        "MHcK2vKS0LZHJBudruSlIelt4OyO1yABmRNjjWvJibl4hsmXJlAEReAD4V35iIk" & _
-        "PcsAydbKpCdE7N3JTdk5fOI="
-    Const SETTINGS_TRIAL_PRODUCT_KEY As String = "<SETTINGS_TRIAL_PRODUCT_KEY>"
-    Const SERVER_ENCRYPT_KEY As String = "<SERVER_ENCRYPT_KEY>"
-
-    ''' <summary>
-    ''' The registry subkey and value name work as a pair; changing either one points at a different
-    ''' stored value.
-    ''' </summary>
-    Const REGISTRY_ACTIVATE_KEY As String = "SOFTWARE\QuariNex\Excel"
 
     Private m_bProduct As Boolean
 
