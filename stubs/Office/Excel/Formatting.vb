@@ -189,7 +189,7 @@ Namespace Microsoft.Office.Interop.Excel
                     cell.Value = s
                 ElseIf s.StartsWith("'") Then
                     cell.Value = s.Substring(1)
-                ElseIf Double.TryParse(s, NumberStyles.Float Or NumberStyles.AllowThousands, CultureInfo.CurrentCulture, d) Then
+                ElseIf Double.TryParse(s, NumberStyles.Float, CultureInfo.CurrentCulture, d) AndAlso Not Double.IsNaN(d) AndAlso Not Double.IsInfinity(d) Then
                     cell.Value = d
                 ElseIf DateTime.TryParseExact(s, DateInputs, CultureInfo.InvariantCulture, DateTimeStyles.None, dt) Then
                     StoreDate(cell, dt)

@@ -40,7 +40,7 @@ Namespace Microsoft.Office.Interop.Excel
         End Sub
     End Class
 
-    Public Class Worksheet
+    Partial Public Class Worksheet
         Friend ReadOnly Book As Workbook
         Private m_Name As String
         Private ReadOnly m_Cells As New Dictionary(Of Long, CellData)
@@ -528,7 +528,7 @@ Namespace Microsoft.Office.Interop.Excel
         End Sub
     End Class
 
-    Public Class Shapes
+    Partial Public Class Shapes
         Implements IEnumerable
         Private ReadOnly m_Sheet As Worksheet
 
@@ -554,7 +554,7 @@ Namespace Microsoft.Office.Interop.Excel
         End Function
     End Class
 
-    Public Class Shape
+    Partial Public Class Shape
         Public Property Name As String
 
         Friend Sub New(ByVal name As String)
