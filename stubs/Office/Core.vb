@@ -16,12 +16,4 @@ Namespace Microsoft.Office.Core
         RibbonControlSizeLarge = 1
     End Enum
 
-    Public Enum MsoTriState
-        msoTrue = -1
-        msoFalse = 0
-        msoCTrue = 1
-        msoTriStateMixed = -2
-        msoTriStateToggle = -3
-    End Enum
-
 End Namespace

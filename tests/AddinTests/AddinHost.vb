@@ -1,0 +1,80 @@
+Imports System.Reflection
+
+''' <summary>
+''' Starts the add-in once per test run through the host program's own start, and answers the
+''' modal dialogs (message boxes and ShowDialog forms) that a job opens.
+''' </summary>
+Public Module AddinHost
+
+    Private m_App As Excel.Application
+
+    Public ReadOnly Property App As Excel.Application
+        Get
+            If m_App Is Nothing Then
+                m_App = New Excel.Application()
+                Host.HostProgram.StartAddIn(m_App)
+            End If
+            Return m_App
+        End Get
+    End Property
+
+    Public ReadOnly Property Ribbon As RibbonWe
+        Get
+            Return If(App IsNot Nothing, ExcelAddinRenroRen.Globals.Ribbons.RibbonWe, Nothing)
+        End Get
+    End Property
+
+    ''' <summary>A new workbook of three sheets, its first sheet active and A1 selected.</summary>
+    Public Function NewSheet() As Excel.Worksheet
+        Dim book As Excel.Workbook = App.Workbooks.Add()
+        book.Activate()
+        Dim ws As Excel.Worksheet = book.Worksheets(1)
+        ws.Activate()
+        ws.Range("A1").Select()
+        Return ws
+    End Function
+
+    ''' <summary>Raises a ribbon button's Click, as Excel does.</summary>
+    Public Sub Click(ByVal button As RibbonButton)
+        button.PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' Runs action; each modal dialog that opens meanwhile is passed to answer (which may fill it)
+    ''' and closed with the DialogResult answer gives. Returns the message (or title) of each.
+    ''' </summary>
+    Public Function Answering(ByVal action As Action, Optional ByVal answer As Func(Of Form, DialogResult) = Nothing) As List(Of String)
+        Dim lstSeen As New List(Of String)
+        Dim lstDone As New List(Of Form)
+        Dim tmr As New Timer()
+        tmr.Interval = 30
+        AddHandler tmr.Tick, Sub()
+                                 For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                     If frm.Modal AndAlso frm.Visible AndAlso Not lstDone.Contains(frm) Then
+                                         lstDone.Add(frm)
+                                         lstSeen.Add(DialogText(frm))
+                                         frm.DialogResult = If(answer Is Nothing, DialogResult.OK, answer(frm))
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+        Try
+            action()
+        Finally
+            tmr.Stop()
+            tmr.Dispose()
+        End Try
+        Return lstSeen
+    End Function
+
+    ''' <summary>A message box's text (Mono keeps it in a private field), else the form's title.</summary>
+    Private Function DialogText(ByVal frm As Form) As String
+        For Each fld As FieldInfo In frm.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic)
+            If fld.FieldType Is GetType(String) AndAlso fld.Name.ToLower().Contains("text") Then
+                Return CStr(fld.GetValue(frm))
+            End If
+        Next
+        Return frm.Text
+    End Function
+
+End Module
