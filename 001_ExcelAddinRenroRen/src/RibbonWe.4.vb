@@ -254,7 +254,7 @@ Partial Public Class RibbonWe
         End If
     End Sub
 
-    Private Sub btnCellSelectSameValueColumn_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnCellSelectSameValueColumn.Click
+    Private Sub btnCellSelectSameValueColumn_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnCellSelectSameValueRow.Click
         Dim objBaseCell As Microsoft.Office.Interop.Excel.Range
         ' Only the top-left cell of the selection is used. An empty base cell selects nothing
         ' new.
@@ -278,7 +278,7 @@ Partial Public Class RibbonWe
         End If
     End Sub
 
-    Private Sub btnCellSelectSameValueRow_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnCellSelectSameValueRow.Click
+    Private Sub btnCellSelectSameValueRow_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnCellSelectSameValueColumn.Click
         Dim objBaseCell As Microsoft.Office.Interop.Excel.Range
         objBaseCell = Globals.ThisAddIn.Application.Selection.Item(1, 1)
         If Not objBaseCell.Value2 Is Nothing Then
@@ -356,7 +356,7 @@ Partial Public Class RibbonWe
                 ' characters. A value with spaces, surrounding text or non-ASCII characters
                 ' gets no link. The value itself is used as both address and display text.
                 If Not objOneCell.Value2 Is Nothing AndAlso System.Text.RegularExpressions.Regex.IsMatch(objOneCell.Value2, "\As?https?://[-_.!~*'()a-zA-Z0-9;/?:@&=+$,%#]+\z") Then
-                    objOneCell.Hyperlinks.Add(objOneCell, objOneCell.Value2, objOneCell.Value2)
+                    objOneCell.Hyperlinks.Add(objOneCell, objOneCell.Value2, TextToDisplay:=objOneCell.Value2)
                 End If
             Next
         End If

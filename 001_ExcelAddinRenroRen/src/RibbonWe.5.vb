@@ -345,6 +345,7 @@ Partial Public Class RibbonWe
                 bmp.UnlockBits(bmpdt)
                 dlg.Close()
                 MsgBox("ボトムアップ形式のイメージには対応していません。", MsgBoxStyle.Critical, "画像変換")
+                Exit Sub
             End If
 
             Dim Scan0 As IntPtr = bmpdt.Scan0
@@ -439,7 +440,7 @@ Partial Public Class RibbonWe
         Dim width As Integer = CType(sizer.Values, List(Of Object))(0)
         Dim height As Integer = CType(sizer.Values, List(Of Object))(1)
         Dim cellA1 As Excel.Range = Globals.ThisAddIn.Application.Cells(1, "A")
-        Dim rng As Excel.Range = Globals.ThisAddIn.Application.Cells(width, height)
+        Dim rng As Excel.Range = Globals.ThisAddIn.Application.Cells(height, width)
 
         Globals.ThisAddIn.Application.Range(cellA1, rng).Select()
     End Sub

@@ -253,7 +253,7 @@ Public Class dlgCellTextEdit
     Private Sub pbxUpdateText_Click(sender As Object, e As EventArgs) Handles pbxUpdateText.Click
 
         Dim objRange As Excel.Range = m_ExcelApp.Selection(1, 1)
-        objRange.Value2 = txbCellText.Text
+        objRange.Value2 = txbCellText.Text.Replace(vbCrLf, vbLf)
 
     End Sub
 

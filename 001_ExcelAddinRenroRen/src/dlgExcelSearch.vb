@@ -183,7 +183,7 @@ Public Class dlgExcelSearch
 
         pFendaNixDefine.CreateElement(pFendaNixDefine.ElementRoot, "REGX")
         pFendaNixDefine.AddAttribute("name", "クレジットカード")
-        pFendaNixDefine.AddAttribute("value", "\A((4¥d{3})|(5[1-5]¥d{2})|(6011))([- ])?¥d{4}([- ])?¥d{4}([- ])?¥d{4}|3[4,7]¥d{13}\z")
+        pFendaNixDefine.AddAttribute("value", "\A((4\d{3})|(5[1-5]\d{2})|(6011))([- ])?\d{4}([- ])?\d{4}([- ])?\d{4}|3[4,7]\d{13}\z")
 
     End Sub
 
@@ -203,7 +203,6 @@ Public Class dlgExcelSearch
     Private Sub btnSearch_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSearch.Click
         '検索ボタン押下
         Dim evnobexRet As evnobexReturns
-        Dim sFirstCell As String
 
         '検索結果クリア
         lvResult.Items.Clear()
@@ -271,12 +270,10 @@ Public Class dlgExcelSearch
 
         ' 検索結果リストビュー上を先頭セルを選択し表示
         lblBookName.Text = Globals.ThisAddIn.Application.ActiveWorkbook.Name
-        sFirstCell = ""
         If lvResult.Items.Count > 0 Then
-            ' Column 1 holds the cell address in A1 form without dollar signs, as written by the
-            ' search routines.
-            sFirstCell = lvResult.Items(0).SubItems(1).Text
-            Globals.ThisAddIn.Application.Application.Range(sFirstCell).Select()
+            ' Selecting the first hit in the list selects its cell on its own sheet, as a click on
+            ' it does; a header or footer hit selects no cell.
+            lvResult.Items(0).Selected = True
         Else
             MsgBox("指定されたテキストは見つかりませんでした。", MsgBoxStyle.Information, "検索")
         End If

@@ -136,9 +136,9 @@ Public Class frmSelecterData
                 ' included, are stored as text.
                 sVal = cell.Value2
             End If
+            m_dtResult.Columns.Add(sVal)
+            m_dtSource.Columns.Add(sVal)
             If sVal.Length > 0 Then
-                m_dtResult.Columns.Add(sVal)
-                m_dtSource.Columns.Add(sVal)
                 cbxKeyColumn.Items.Add(sVal)
             End If
         Next
@@ -156,8 +156,7 @@ Public Class frmSelecterData
                 If Not cell.Value2 Is Nothing Then
                     sVal = cell.Value2
                 End If
-                ' Cells are stored by position, so this relies on every header cell having been
-                ' non-blank and added as a column.
+                ' Cells are stored by position: every header cell, blank or not, has a column.
                 oDR(j - 1) = sVal
             Next
             m_dtSource.Rows.Add(oDR)

@@ -388,6 +388,18 @@ Public Class frmSelecterRange
         End If
     End Sub
 
+    ''' <summary>
+    ''' Mono's grid removes the selected rows for the Delete key without raising UserDeletedRow,
+    ''' so their names are deleted here as the key arrives.
+    ''' </summary>
+    Private Sub dgvRanges_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles dgvRanges.KeyDown
+        If e.KeyCode = Keys.Delete AndAlso Me.dgvRanges.AllowUserToDeleteRows Then
+            For Each drRow As DataGridViewRow In Me.dgvRanges.SelectedRows
+                dgvRange_UserDeletedRow(sender, New DataGridViewRowEventArgs(drRow))
+            Next
+        End If
+    End Sub
+
     Private Sub dgvRange_UserDeletedRow(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowEventArgs) Handles dgvRanges.UserDeletedRow
         Dim rnmName As Microsoft.Office.Interop.Excel.Name = e.Row.Tag
         Try

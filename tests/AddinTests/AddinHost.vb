@@ -67,6 +67,29 @@ Public Module AddinHost
         Return lstSeen
     End Function
 
+    ''' <summary>
+    ''' Runs action with the modifier keys (Shift, Control, Alt) held down, as Control.ModifierKeys reads
+    ''' them: Mono keeps the keyboard state in its X11 driver's key table.
+    ''' </summary>
+    Public Sub Holding(ByVal modifiers As Keys, ByVal action As Action)
+        Dim kb As Object = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11").GetField("Keyboard", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
+        Dim table() As Byte = kb.GetType().GetField("key_state_table", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(kb)
+        Dim lstKeys As New List(Of Keys)
+        If (modifiers And Keys.Shift) = Keys.Shift Then lstKeys.Add(Keys.ShiftKey)
+        If (modifiers And Keys.Control) = Keys.Control Then lstKeys.Add(Keys.ControlKey)
+        If (modifiers And Keys.Alt) = Keys.Alt Then lstKeys.Add(Keys.Menu)
+        For Each k In lstKeys
+            table(k) = table(k) Or &H80
+        Next
+        Try
+            action()
+        Finally
+            For Each k In lstKeys
+                table(k) = table(k) And &H7F
+            Next
+        End Try
+    End Sub
+
     ''' <summary>A message box's text (Mono keeps it in a private field), else the form's title.</summary>
     Private Function DialogText(ByVal frm As Form) As String
         For Each fld As FieldInfo In frm.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic)
