@@ -188,6 +188,8 @@ Public Class ATSPfrmSearchOasX
     Private Sub btnAdd_Click(sender As System.Object, e As System.EventArgs) Handles btnAdd.Click
         Dim oResults As evnobex.evnobexReturns
         Dim oForm As ATSPfrmWeAutoShape = DirectCast(Me.Owner, ATSPfrmWeAutoShape)
+        ' SetAutoShape fills the grid the palette shows, so the palette shows the whiteboard first.
+        oForm.tvFolder.SelectedNode = oForm.tvFolder.Nodes(0)
 
         For Each row As DataGridViewRow In dgvSearchResult.Rows
             ' An unchecked cell that was never touched holds Nothing, and CBool turns that into

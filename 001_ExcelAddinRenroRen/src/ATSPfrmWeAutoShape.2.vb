@@ -241,8 +241,8 @@ Partial Public Class ATSPfrmWeAutoShape
 
         ' The parent of the root folder is watched. For example, "C:\Shapes\Parts" gives
         ' "C:\Shapes", and "D:\Shapes" gives "D:", which becomes "D:\" because "D:" alone is
-        ' drive-relative. The root folder must contain a backslash.
-        Dim iLastPos As Integer = m_sRootFolder.LastIndexOf("\")
+        ' drive-relative. The root folder must contain a separator (a slash under Mono).
+        Dim iLastPos As Integer = m_sRootFolder.LastIndexOfAny("\/".ToCharArray())
         m_sWatchFolder = m_sRootFolder.Substring(0, iLastPos)
         If m_sWatchFolder.Substring(m_sWatchFolder.Length - 1, 1) = ":" Then
             m_sWatchFolder &= "\"

@@ -1078,8 +1078,9 @@ Partial Public Class ATSPfrmWeAutoShape
         ' ファイル削除
         Try
             ' The file goes to the Recycle Bin. If the delete fails or is cancelled, the grid is
-            ' left as it was.
-            My.Computer.FileSystem.DeleteFile(sFile, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
+            ' left as it was. FileIO.FileSystem is called itself: Mono's My.Computer.FileSystem
+            ' passes DeleteFile on to DeleteDirectory, which fails on a file.
+            FileIO.FileSystem.DeleteFile(sFile, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
         Catch ex As Exception
             Return
         End Try

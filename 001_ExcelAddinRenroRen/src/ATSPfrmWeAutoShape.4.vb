@@ -142,7 +142,14 @@ Partial Public Class ATSPfrmWeAutoShape
             nCount += 1
         Next
         g.Dispose()
-        If bClipboard Then Clipboard.SetImage(ThumbnailImg)
+        If bClipboard Then
+            ' Mono's clipboard keeps no bitmap, so the sheet also goes as PNG, as Office puts one.
+            Dim dobj As New DataObject(DataFormats.Bitmap, ThumbnailImg)
+            Dim png As New IO.MemoryStream()
+            ThumbnailImg.Save(png, Imaging.ImageFormat.Png)
+            dobj.SetData("PNG", png)
+            Clipboard.SetDataObject(dobj, True)
+        End If
         If bSave Then
             Try
                 ThumbnailImg.Save(sFileName, Imaging.ImageFormat.Png)
@@ -347,7 +354,7 @@ Partial Public Class ATSPfrmWeAutoShape
 
             ' The watcher watches the parent of the data folder. "D:\Data\Shapes" gives "D:\Data".
             ' "D:\Shapes" gives "D:", which gets a backslash added to become "D:\".
-            Dim nParent As Integer = m_sRootFolder.LastIndexOf("\")
+            Dim nParent As Integer = m_sRootFolder.LastIndexOfAny("\/".ToCharArray())
             m_sWatchFolder = m_sRootFolder.Substring(0, nParent)
             If m_sWatchFolder.Substring(m_sWatchFolder.Length - 1, 1) = ":" Then
                 m_sWatchFolder &= "\"
@@ -493,6 +500,8 @@ Partial Public Class ATSPfrmWeAutoShape
 
         Dim dobj As IDataObject = Clipboard.GetDataObject
         Dim img As Bitmap = Clipboard.GetImage
+        ' Mono's clipboard keeps no bitmap; the PNG that Office also puts there is read instead.
+        If img Is Nothing AndAlso dobj.GetDataPresent("PNG") Then img = New Bitmap(CType(dobj.GetData("PNG"), IO.MemoryStream))
         If img Is Nothing Then
             retData.Code = -1
             Return retData

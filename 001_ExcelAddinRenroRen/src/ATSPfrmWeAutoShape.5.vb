@@ -829,8 +829,8 @@ Partial Public Class ATSPfrmWeAutoShape
 
     Private Function IsMyFolderElement(ByVal sCreatedFile As String) As Boolean
         '発生したイベントは自分が管理しているフォルダのうちか
-        Dim MyFolder() As String = m_sRootFolder.Split("\")
-        Dim CreatedFolder() As String = sCreatedFile.Split("\")
+        Dim MyFolder() As String = m_sRootFolder.Split("\/".ToCharArray())
+        Dim CreatedFolder() As String = sCreatedFile.Split("\/".ToCharArray())
 
         Dim idx As Integer
 
@@ -958,8 +958,11 @@ Partial Public Class ATSPfrmWeAutoShape
         If folderTvNode Is Nothing Then
             Exit Sub
         End If
+        Dim parentTvNode As TreeNode = folderTvNode.Parent
         folderTvNode.Remove()
         folderTvNode.Remove()
+        ' Mono's tree selects nothing when the selected node goes; Windows selects another one.
+        If tvFolder.SelectedNode Is Nothing Then tvFolder.SelectedNode = parentTvNode
         If CurrentFolder.Length <> 0 Then
             tsslMessage.Text = "フォルダが削除されました。"
         End If
@@ -973,7 +976,7 @@ Partial Public Class ATSPfrmWeAutoShape
             ' not release them.
             For Each row In dgvImage.Rows
                 For Each cell In row.Cells
-                    CType(cell.Value, Image).Dispose()
+                    If cell.Value IsNot Nothing Then CType(cell.Value, Image).Dispose()
                 Next
             Next
             dgvImage.Rows.Clear()

@@ -25,6 +25,14 @@ Namespace Microsoft.Office.Interop.Excel
         Partial Private Sub OnPaste(ByVal destination As Range, ByVal pasteType As Integer, ByRef handled As Boolean)
         End Sub
 
+        ''' A later part may add a picture of the copied range to the clipboard.
+        Partial Private Sub OnCopyPicture(ByVal source As Range)
+        End Sub
+
+        ''' A later part may paste shapes from the clipboard and set handled.
+        Partial Private Sub OnPasteShapes(ByVal destination As Range, ByRef handled As Boolean)
+        End Sub
+
         Public ReadOnly Property Application As Application
             Get
                 Return DirectCast(Me, Application)
@@ -62,6 +70,7 @@ Namespace Microsoft.Office.Interop.Excel
         Public ReadOnly Property Selection As Object
             Get
                 If m_ActiveWorkbook Is Nothing Then Return Nothing
+                If Sheet.ShapeSelection() IsNot Nothing Then Return Sheet.ShapeSelection()
                 Return New Range(Sheet, Sheet.Selected.Select(Function(a) a.Clone()).ToList())
             End Get
         End Property
@@ -143,11 +152,13 @@ Namespace Microsoft.Office.Interop.Excel
             m_ClipSource = source
             m_ClipCut = cut
             OnCopy(source, cut)
+            OnCopyPicture(source)
         End Sub
 
         Friend Sub PasteTo(ByVal destination As Range, ByVal pasteType As Integer, ByVal skipBlanks As Boolean, ByVal transpose As Boolean, ByVal selectResult As Boolean)
             Dim handled As Boolean = False
             OnPaste(destination, pasteType, handled)
+            If Not handled AndAlso pasteType = XlPasteType.xlPasteAll Then OnPasteShapes(destination, handled)
             If handled OrElse m_ClipSource Is Nothing Then Return
             Dim pasted As Range = CopyBlock(m_ClipSource, destination, pasteType, skipBlanks, transpose, m_ClipCut)
             If m_ClipCut Then m_ClipSource = Nothing
