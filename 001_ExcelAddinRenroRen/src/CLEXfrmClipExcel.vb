@@ -132,6 +132,8 @@ Public Class CLEXfrmClipExcel
     End Property
 
     Private Sub CLEXfrmClipExcel_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.Closing
+        ' The watcher is no component of the form: it stops with the window, whose events it raised.
+        FileSystemWatcher1.EnableRaisingEvents = False
         SaveWhiteBoard()
         DirectCast(Me.Owner, frmWeControl).ExcelClearReferer()
     End Sub
@@ -234,13 +236,15 @@ lblEnd:
             p_SysSettings.SetValue("DataFolder", m_sRootFolder)
             p_SysSettings.Save()
         End If
+        ' Mono: the default folder is written with backslashes, which are no separator there.
+        m_sRootFolder = m_sRootFolder.Replace("\"c, Path.DirectorySeparatorChar)
 
         m_sShareWebAccount = p_SysSettings.GetValue("ShareWebAccount")
         m_sShareWebPassword = p_SysSettings.GetValue("ShareWebPassword")
 
         m_bShift = False
         m_tvNodeFocus = Nothing
-        Dim nLastIndex As Integer = m_sRootFolder.LastIndexOf("\")
+        Dim nLastIndex As Integer = m_sRootFolder.LastIndexOf(Path.DirectorySeparatorChar)
         m_sWatchFolder = m_sRootFolder.Substring(0, nLastIndex)
         If m_sWatchFolder.Substring(m_sWatchFolder.Length - 1, 1) = ":" Then
             m_sWatchFolder += "\"
@@ -424,7 +428,7 @@ lblEnd:
             If m_bProduct = False Then
                 If m_lstXmlDocMomentary.Count >= 20 Then
                     evnobexReturns.AddErrorMessage("プレイヤーでのホワイトボードへの登録は20個までです。")
-                    evnobexReturns.Code = -1
+                    evnobexReturns.Code = 1
                     evnobexReturns2 = evnobexReturns
                 Else
                     evnobexReturns2 = AddFromClipboardToMomentary()
@@ -436,7 +440,7 @@ lblEnd:
             If m_bProduct = False Then
                 If Not tvFolder.SelectedNode Is tvFolder.Nodes(0) Then
                     evnobexReturns.AddErrorMessage("この機能はプレイヤーでは使用できません。")
-                    evnobexReturns.Code = -1
+                    evnobexReturns.Code = 1
                     evnobexReturns2 = evnobexReturns
                 Else
                     evnobexReturns2 = AddFromClipboard()
@@ -563,12 +567,12 @@ lblEnd:
                     End If
                 Next
                 If bFound Then
-                    dgvr.Cells(1).Value = xmlElm.GetAttribute("name")
-                    dgvr.Cells(2).Value = xmlElm.GetAttribute("notice")
                     Dim cf As New cClipFile
                     cf.FilePath = sFilePath
                     cf.xmlDoc = fendaNix.xmlDocument
                     dgvr.Tag = cf
+                    dgvr.Cells(1).Value = xmlElm.GetAttribute("name")
+                    dgvr.Cells(2).Value = xmlElm.GetAttribute("notice")
                 End If
             End If
             evnobexReturns.Value = nRowIndex
@@ -609,6 +613,8 @@ lblEnd:
         evnobexReturns.Value = Nothing
 
         Dim bm As Bitmap = Clipboard.GetImage()
+        ' Mono's clipboard keeps no bitmap; the PNG that Excel also puts there is read instead.
+        If bm Is Nothing AndAlso Clipboard.ContainsData("PNG") Then bm = New Bitmap(CType(Clipboard.GetData("PNG"), IO.MemoryStream))
         If bm Is Nothing Then
             evnobexReturns.Code = 100
             Return evnobexReturns
@@ -790,11 +796,12 @@ lblEnd:
         Dim sFilePath As String
         sFilePath = fmSaveParts.txbFileName.Text
 
-        Try
-            xmlDoc.Save(sFilePath)
-        Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.Critical, "シート部品ファイル保存")
-        End Try
+        Dim fendaNix As New fendaNix(xmlDoc)
+        fendaNix.DefaultFileName = sFilePath
+        If SavePropertys(fendaNix, fmSaveParts.txbPartsName.Text.Trim, fmSaveParts.txbNotice.Text.Trim, fmSaveParts.dgvTag).Code <> 0 Then
+            MsgBox(fendaNix.Result.ErrorMessage, MsgBoxStyle.Critical, "シート部品ファイル保存")
+            Exit Sub
+        End If
 
         Dim nId As Integer
         nId = dgvParts.CurrentRow.Index()
@@ -1008,7 +1015,11 @@ lblEnd:
             For Each sFilePath In Directory.GetFiles(sFolder, "*.ssx")
                 xmlDoc = New XmlDocument
                 xmlDoc.XmlResolver = Nothing
-                xmlDoc.Load(sFilePath)
+                Try
+                    xmlDoc.Load(sFilePath)
+                Catch ex As XmlException
+                    Continue For
+                End Try
                 xmlElm = xmlDoc.DocumentElement.ChildNodes(0)
 
                 Dim cf As New cClipFile
@@ -1303,7 +1314,8 @@ lblEnd:
 
         End Select
 
-        dgvParts.CommitEdit(DataGridViewDataErrorContexts.Commit)
+        ' Mono raises CellValueChanged again on every CommitEdit, so only a pending edit is committed.
+        If dgvParts.IsCurrentCellDirty Then dgvParts.CommitEdit(DataGridViewDataErrorContexts.Commit)
 
         If Not tvFolder.SelectedNode Is tvFolder.Nodes(0) Then
             Try
@@ -1320,6 +1332,8 @@ lblEnd:
         End If
 
         If tvFolder.SelectedNode Is tvFolder.Nodes(0) Then      'ホワイトボード選択の場合
+            m_lstXmlDocMomentary.Remove(CType(e.Row.Tag, cClipFile).xmlDoc)
+            SaveWhiteBoard()
             pbxImage1.Width = 0
             pbxImage1.Height = 0
             If dgvParts.RowCount > 0 Then
@@ -1414,8 +1428,8 @@ lblEnd:
     End Sub
 
     Private Function IsMyFolderElement(ByVal sCreatedFile As String) As Boolean
-        Dim saRootFolder() As String = m_sRootFolder.Split("\")
-        Dim saCreated() As String = sCreatedFile.Split("\")
+        Dim saRootFolder() As String = m_sRootFolder.Split(Path.DirectorySeparatorChar)
+        Dim saCreated() As String = sCreatedFile.Split(Path.DirectorySeparatorChar)
         If saRootFolder.Length > saCreated.Length Then
             Return False
         End If
@@ -1448,7 +1462,7 @@ lblEnd:
         Dim sFolder As String = ""
         Dim bFound As Boolean = False
         For nId As Integer = 1 To 10000
-            sFolder = sParentFolder & "\新しいフォルダー"
+            sFolder = sParentFolder & Path.DirectorySeparatorChar & "新しいフォルダー"
             If nId > 1 Then
                 sFolder &= " (" & nId & ")"
             End If
@@ -1775,7 +1789,7 @@ lblEnd:
                 Exit Sub
             End If
 
-            Dim sNewFolder As String = e.Node.Parent.Tag & "\" & e.Label
+            Dim sNewFolder As String = e.Node.Parent.Tag & Path.DirectorySeparatorChar & e.Label
             Dim ary() As Char = Path.GetInvalidFileNameChars()
             If e.Label.IndexOfAny(ary) >= 0 Then
                 MsgBox("フォルダ名に使えない文字が使われています。", MsgBoxStyle.Critical, "フォルダ名異常")
@@ -1827,7 +1841,7 @@ lblEnd:
         tvFolder.Nodes(1).Expand()
         tvFolder.SelectedNode = tvFolder.Nodes(1)
 
-        Dim nLastIndex As Integer = m_sRootFolder.LastIndexOf("\")
+        Dim nLastIndex As Integer = m_sRootFolder.LastIndexOf(Path.DirectorySeparatorChar)
         m_sWatchFolder = m_sRootFolder.Substring(0, nLastIndex)
         If m_sWatchFolder.Substring(m_sWatchFolder.Length - 1, 1) = ":" Then
             m_sWatchFolder += "\"
@@ -1931,7 +1945,7 @@ lblEnd:
     ' ホワイトボード登録。
     Private Sub tsmiPasteFromFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmiPasteFromFile.Click
         tsslMessage.Text = ""
-        If m_bProduct = False AndAlso tvFolder.SelectedNode Is tvFolder.Nodes(0) AndAlso m_lstXmlDocMomentary.Count >= 20 Then
+        If m_bProduct = False AndAlso m_lstXmlDocMomentary.Count >= 20 Then
             MsgBox("プレイヤーでのホワイトボードへの登録は20個までです。", MsgBoxStyle.Critical, "ホワイトボード登録")
             Exit Sub
         End If
@@ -2025,7 +2039,7 @@ lblEnd:
         xmlElm = xmlDoc.DocumentElement.SelectSingleNode("DATA")
         Dim sOper As String = xmlElm.GetAttribute("oper")
         Dim sFileSource As String = xmlElm.GetAttribute("file")
-        Dim sFileTarget As String = tvFolder.SelectedNode.Tag & "\" & Path.GetFileName(sFileSource)
+        Dim sFileTarget As String = tvFolder.SelectedNode.Tag & Path.DirectorySeparatorChar & Path.GetFileName(sFileSource)
 
         If sFileSource = sFileTarget Then
             tsslMessage.Text = "同じフォルダにはコピーできません。"

@@ -445,8 +445,8 @@ Partial Public Class RibbonWe
         dlg.sAuthURL = "http://activation.example/activation/productactivation.aspx"
         dlg.sServerEncryptKey = SERVER_ENCRYPT_KEY
         dlg.sServerEncryptSalt = SERVER_ENCRYPT_KEY
-        dlg.sSettingsEncryptKey = "YOUR_SETTINGS_ENCRYPT_KEY"
-        dlg.sSettingsEncryptSalt = "YOUR_SETTINGS_ENCRYPT_KEY"
+        dlg.sSettingsEncryptKey = m_sPassword
+        dlg.sSettingsEncryptSalt = m_sSalt
         dlg.SysSettings = p_SysSettings
 
 
