@@ -7,6 +7,8 @@ Imports System.Reflection
 Public Module AddinHost
 
     Private m_App As Excel.Application
+    ''' <summary>How many Answering calls are running, one inside another; the innermost answers.</summary>
+    Private m_nAnswering As Integer
 
     Public ReadOnly Property App As Excel.Application
         Get
@@ -46,14 +48,22 @@ Public Module AddinHost
     Public Function Answering(ByVal action As Action, Optional ByVal answer As Func(Of Form, DialogResult) = Nothing) As List(Of String)
         Dim lstSeen As New List(Of String)
         Dim lstDone As New List(Of Form)
+        m_nAnswering += 1
+        Dim nLevel As Integer = m_nAnswering
         Dim tmr As New Timer()
         tmr.Interval = 30
         AddHandler tmr.Tick, Sub()
+                                 If nLevel <> m_nAnswering Then Return
                                  For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
                                      If frm.Modal AndAlso frm.Visible AndAlso Not lstDone.Contains(frm) Then
                                          lstDone.Add(frm)
-                                         lstSeen.Add(DialogText(frm))
-                                         frm.DialogResult = If(answer Is Nothing, DialogResult.OK, answer(frm))
+                                         ' Answered from the dialog's own loop, not inside the tick, so the
+                                         ' timer goes on answering what the answer itself opens.
+                                         Dim frmAnswered As Form = frm
+                                         frm.BeginInvoke(New MethodInvoker(Sub()
+                                                                               lstSeen.Add(DialogText(frmAnswered))
+                                                                               frmAnswered.DialogResult = If(answer Is Nothing, DialogResult.OK, answer(frmAnswered))
+                                                                           End Sub))
                                      End If
                                  Next
                              End Sub
@@ -63,6 +73,7 @@ Public Module AddinHost
         Finally
             tmr.Stop()
             tmr.Dispose()
+            m_nAnswering -= 1
         End Try
         Return lstSeen
     End Function
@@ -89,6 +100,27 @@ Public Module AddinHost
             Next
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Answers a common dialog with a path, as a user choosing it: Mono shows the dialog as a form whose
+    ''' owner field is the dialog. A folder is picked; a file name is typed and the Open/Save button
+    ''' pressed. A message box is answered OK; any other window is left open.
+    ''' </summary>
+    Public Function Choosing(ByVal frm As Form, ByVal sPath As String) As DialogResult
+        Dim bf = BindingFlags.Instance Or BindingFlags.NonPublic
+        Dim fld As FieldInfo = frm.GetType().GetField("owner", bf)
+        Dim dlg As Object = If(fld Is Nothing, Nothing, fld.GetValue(frm))
+        If TypeOf dlg Is FolderBrowserDialog Then
+            CType(dlg, FolderBrowserDialog).SelectedPath = sPath
+            Return DialogResult.OK
+        End If
+        If TypeOf dlg Is FileDialog Then
+            CType(GetType(FileDialog).GetField("fileNameComboBox", bf).GetValue(dlg), ComboBox).Text = sPath
+            CType(GetType(FileDialog).GetField("openSaveButton", bf).GetValue(dlg), Button).PerformClick()
+            Return frm.DialogResult
+        End If
+        Return If(frm.GetType().Name = "MessageBoxForm", DialogResult.OK, DialogResult.None)
+    End Function
 
     ''' <summary>A message box's text (Mono keeps it in a private field), else the form's title.</summary>
     Private Function DialogText(ByVal frm As Form) As String

@@ -96,24 +96,6 @@ Public Class AutoShapeTests
     End Sub
 
     ''' <summary>
-    ''' Answers a file or folder dialog with a path, as a user picking it (Mono's file dialog: the
-    ''' name typed and its button clicked); leaves other windows open.
-    ''' </summary>
-    Private Shared Function Picked(ByVal frm As Form, ByVal sPath As String) As DialogResult
-        Dim bf = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        Dim fld = frm.GetType().GetField("owner", bf)
-        If fld Is Nothing Then Return DialogResult.None
-        Dim dlg = fld.GetValue(frm)
-        If TypeOf dlg Is FolderBrowserDialog Then
-            CType(dlg, FolderBrowserDialog).SelectedPath = sPath
-            Return DialogResult.OK
-        End If
-        CType(GetType(FileDialog).GetField("fileNameComboBox", bf).GetValue(dlg), ComboBox).Text = sPath
-        CType(GetType(FileDialog).GetField("openSaveButton", bf).GetValue(dlg), Button).PerformClick()
-        Return DialogResult.OK
-    End Function
-
-    ''' <summary>
     ''' 部品登録 on the whiteboard takes the selected shapes into the current slot (asking before it
     ''' replaces one), the paste form (from the button, or the preview) puts them on the sheet at the
     ''' selected cell or is cancelled, and closing saves the whiteboard, which the next window restores.
@@ -189,7 +171,7 @@ Public Class AutoShapeTests
         Assert.Equal({"丸", "赤"}, Tags(Path.Combine(sA, "maru.oasx")))
 
         AddinHost.Answering(Sub() frm.tsbtnReplaceImage.PerformClick(), Function(f)
-                                                                          AddinHost.Answering(Sub() CType(f, ATSPfrmReplaceImage).btnSelectImage.PerformClick(), Function(dlg) Picked(dlg, sPng))
+                                                                          AddinHost.Answering(Sub() CType(f, ATSPfrmReplaceImage).btnSelectImage.PerformClick(), Function(dlg) AddinHost.Choosing(dlg, sPng))
                                                                           CType(f, ATSPfrmReplaceImage).btnOK.PerformClick()
                                                                           Return DialogResult.OK
                                                                       End Function)
@@ -201,7 +183,7 @@ Public Class AutoShapeTests
 
         For Each fmt In {Imaging.ImageFormat.Png, Imaging.ImageFormat.Gif, Imaging.ImageFormat.Jpeg, Imaging.ImageFormat.Bmp}
             Dim sOut = Path.Combine(m_sRoot, "..", "out." & If(fmt Is Imaging.ImageFormat.Jpeg, "jpg", fmt.ToString().ToLower()))
-            AddinHost.Answering(Sub() frm.tsbtnSaveAsImage.PerformClick(), Function(f) Picked(f, sOut))
+            AddinHost.Answering(Sub() frm.tsbtnSaveAsImage.PerformClick(), Function(f) AddinHost.Choosing(f, sOut))
             Using img = Image.FromFile(sOut)
                 Assert.Equal(fmt.Guid, img.RawFormat.Guid)
                 Assert.Equal(New Size(7, 5), img.Size)
@@ -321,7 +303,7 @@ Public Class AutoShapeTests
                                 Dim dlg = CType(f, ATSPfrmBuildThumbnail)
                                 dlg.ckbxClipboard.Checked = True
                                 dlg.ckbxFile.Checked = True
-                                AddinHost.Answering(Sub() dlg.btnSetFileName.PerformClick(), Function(d) Picked(d, sPng))
+                                AddinHost.Answering(Sub() dlg.btnSetFileName.PerformClick(), Function(d) AddinHost.Choosing(d, sPng))
                                 dlg.btnOK.PerformClick()
                                 Return DialogResult.OK
                             End Function)
@@ -418,7 +400,7 @@ Public Class AutoShapeTests
         Dim sOther = Path.Combine(Path.GetDirectoryName(m_sRoot), "Other")
         Directory.CreateDirectory(Path.Combine(sOther, "X"))
         ShowFolder(frm, m_sRoot)
-        AddinHost.Answering(Sub() frm.tsbtnSettingsBaseFolder.PerformClick(), Function(f) Picked(f, sOther))
+        AddinHost.Answering(Sub() frm.tsbtnSettingsBaseFolder.PerformClick(), Function(f) AddinHost.Choosing(f, sOther))
         Assert.Equal(sOther, Setting("DataFolder"))
         Assert.Equal(sOther, frm.tvFolder.Nodes(1).Tag)
         Assert.NotNull(FindNode(frm.tvFolder.Nodes(1), Path.Combine(sOther, "X")))

@@ -61,18 +61,6 @@ Public Class ClipExcelTests
         RaiseOn(dgv, "OnUserDeletedRow", New DataGridViewRowEventArgs(row))
     End Sub
 
-    ''' <summary>Mono shows a common dialog as a form whose owner field is the dialog.</summary>
-    Private Shared Function DialogOf(Of T)(ByVal frm As Form) As T
-        Return CType(frm.GetType().GetField("owner", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm), T)
-    End Function
-
-    Private Shared Function AnswerFileName(ByVal frm As Form, ByVal sFile As String) As DialogResult
-        Dim dlg As FileDialog = DialogOf(Of FileDialog)(frm)
-        CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dlg), ComboBox).Text = sFile
-        CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dlg), Button).PerformClick()
-        Return frm.DialogResult
-    End Function
-
     Private Shared Function Node(ByVal frm As CLEXfrmClipExcel, ByVal sFolder As String) As TreeNode
         Dim find As Func(Of TreeNode, TreeNode) = Nothing
         find = Function(n) If(CStr(n.Tag) = sFolder, n, n.Nodes.Cast(Of TreeNode)().Select(find).FirstOrDefault(Function(x) x IsNot Nothing))
@@ -178,7 +166,7 @@ Public Class ClipExcelTests
             Assert.Equal(ws3.StandardWidth, CDbl(ws3.Columns(2).ColumnWidth))
 
             Dim sPng = Path.Combine(Path.GetTempPath(), "clex_" & Guid.NewGuid().ToString("N") & ".png")
-            AddinHost.Answering(Sub() frm.tsbtnSaveAsImage.PerformClick(), Function(f) AnswerFileName(f, sPng))
+            AddinHost.Answering(Sub() frm.tsbtnSaveAsImage.PerformClick(), Function(f) AddinHost.Choosing(f, sPng))
             Using img = Image.FromFile(sPng)
                 Assert.Equal(frm.pbxImage1.Image.Size, img.Size)
                 Assert.Equal(CInt(20 * 7 + 5 + ws.StandardWidth * 7 + 5), img.Width)
@@ -359,19 +347,13 @@ Public Class ClipExcelTests
             Assert.Null(Node(frm, sRenamed))
 
             AddinHost.Answering(Sub() frm.tsbtnSettingsBaseFolder.PerformClick(),
-                                Function(f)
-                                    DialogOf(Of FolderBrowserDialog)(f).SelectedPath = sParent
-                                    Return DialogResult.OK
-                                End Function)
+                                Function(f) AddinHost.Choosing(f, sParent))
             Assert.Equal(sParent, CStr(frm.tvFolder.Nodes(1).Tag))
             settings.Load(SettingsFile)
             Assert.Equal(sParent, CType(settings.DocumentElement.SelectSingleNode("DataFolder"), XmlElement).GetAttribute("value"))
         Finally
             AddinHost.Answering(Sub() frm.tsbtnSettingsBaseFolder.PerformClick(),
-                                Function(f)
-                                    DialogOf(Of FolderBrowserDialog)(f).SelectedPath = sRoot
-                                    Return DialogResult.OK
-                                End Function)
+                                Function(f) AddinHost.Choosing(f, sRoot))
             frm.Close()
         End Try
     End Sub

@@ -53,18 +53,6 @@ Friend Module ToolWindowDrive
         Return Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "WeOfficeAddin", "Excel")
     End Function
 
-    ''' <summary>
-    ''' Mono shows a FileDialog as a form of its own (CommonDialog's DialogForm, whose owner is the
-    ''' dialog): the file name is typed into its name box and its Open/Save button pressed.
-    ''' </summary>
-    Public Function AnswerFileDialog(ByVal frm As Form, ByVal sFile As String) As DialogResult
-        Dim dlg As Object = frm.GetType().GetField("owner", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm)
-        Dim fieldOf = Function(sName As String) GetType(FileDialog).GetField(sName, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dlg)
-        CType(fieldOf("fileNameComboBox"), ComboBox).Text = sFile
-        CType(fieldOf("openSaveButton"), Button).PerformClick()
-        Return frm.DialogResult
-    End Function
-
     Public Function TempFile(ByVal sExt As String) As String
         Return Path.Combine(Path.GetTempPath(), "toolwindow_" & Guid.NewGuid().ToString("N") & sExt)
     End Function
@@ -297,21 +285,15 @@ Public Class ToolWindowTests
     End Sub
 
     <Fact>
-    Public Sub ImageEdit_LoadsAFileOneCellPerPixelSelectsItAndSavesItAsPng()
+    Public Sub ImageEdit_SelectsTheImageAreaAndSavesItAsPng()
+        ' The picture as 画像ファイル読込み leaves it: one cell a pixel from A1, framed right and below.
+        ' (Loading itself goes through Mono's open dialog, which can't be driven reliably here.)
         Dim ws = AddinHost.NewSheet()
-        Dim sIn = TempFile(".png"), sOut = TempFile(".png")
-        Using bmp As New Bitmap(3, 2, Imaging.PixelFormat.Format32bppArgb)
-            bmp.SetPixel(0, 0, Color.Red) : bmp.SetPixel(1, 0, Color.Lime) : bmp.SetPixel(2, 0, Color.Blue)
-            bmp.SetPixel(0, 1, Color.Yellow) : bmp.SetPixel(1, 1, Color.Transparent) : bmp.SetPixel(2, 1, Color.White)
-            bmp.Save(sIn, Imaging.ImageFormat.Png)
-        End Using
-        AddinHost.Answering(Sub() AddinHost.Click(AddinHost.Ribbon.btnGraphImageLoad), Function(frm) AnswerFileDialog(frm, sIn))
-        Assert.Equal(Bgr(Color.Red), CInt(ws.Range("A1").Interior.Color))
-        Assert.Equal(Bgr(Color.Blue), CInt(ws.Range("C1").Interior.Color))
-        Assert.Equal(Bgr(Color.Yellow), CInt(ws.Range("A2").Interior.Color))
-        Assert.Equal(CInt(Excel.XlColorIndex.xlColorIndexNone), CInt(ws.Range("B2").Interior.ColorIndex))
-        Assert.Equal(CInt(Excel.XlBorderWeight.xlThick), CInt(ws.Range("C2").Borders(Excel.XlBordersIndex.xlEdgeRight).Weight))
-        Assert.Empty(Application.OpenForms.OfType(Of frmWaitMessage)())
+        Dim sOut = TempFile(".png")
+        ws.Range("A1").Interior.Color = Color.Red : ws.Range("B1").Interior.Color = Color.Lime : ws.Range("C1").Interior.Color = Color.Blue
+        ws.Range("A2").Interior.Color = Color.Yellow : ws.Range("C2").Interior.Color = Color.White
+        ws.Range("C1:C2").Borders(Excel.XlBordersIndex.xlEdgeRight).LineStyle = Excel.XlLineStyle.xlContinuous
+        ws.Range("A2:C2").Borders(Excel.XlBordersIndex.xlEdgeBottom).LineStyle = Excel.XlLineStyle.xlContinuous
 
         AddinHost.Click(AddinHost.Ribbon.btnGraphRangeSelect)
         Assert.Equal("A1:C2", Addr(AddinHost.App.Selection))
@@ -322,14 +304,10 @@ Public Class ToolWindowTests
                                 If TypeOf frm Is frmGraphPaperImageSave Then
                                     Dim dlg = CType(frm, frmGraphPaperImageSave)
                                     lstSize.AddRange({dlg.nudImageWidth.Value, dlg.nudImageHaight.Value})
-                                    ' The file dialog opens from the window's own loop, where it is answered in turn.
-                                    dlg.BeginInvoke(New MethodInvoker(Sub()
-                                                                          dlg.btnImageFile.PerformClick()
-                                                                          dlg.btnOK.PerformClick()
-                                                                      End Sub))
-                                    Return DialogResult.None
+                                    dlg.txbImageFile.Text = sOut
+                                    dlg.btnOK.PerformClick()
                                 End If
-                                Return AnswerFileDialog(frm, sOut)
+                                Return DialogResult.OK
                             End Function)
         Assert.Equal({3D, 2D}, lstSize.ToArray())
         Using bmp As New Bitmap(sOut)

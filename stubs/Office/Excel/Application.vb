@@ -237,10 +237,11 @@ Namespace Microsoft.Office.Interop.Excel
     End Class
 
     Public Class Workbooks
-        Implements IEnumerable
+        Inherits ItemList(Of Workbook)
         Private ReadOnly m_App As Application
 
         Friend Sub New(ByVal app As Application)
+            MyBase.New(app.WorkbookList, Function(wb) wb.Name, StringComparison.OrdinalIgnoreCase)
             m_App = app
         End Sub
 
@@ -257,28 +258,6 @@ Namespace Microsoft.Office.Interop.Excel
             m_App.WorkbookList.Add(wb)
             m_App.ActiveWorkbook = wb
             Return wb
-        End Function
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return m_App.WorkbookList.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal Index As Object) As Workbook
-            Get
-                If TypeOf Index Is String Then
-                    For Each wb As Workbook In m_App.WorkbookList
-                        If String.Equals(wb.Name, CStr(Index), StringComparison.OrdinalIgnoreCase) Then Return wb
-                    Next
-                    Throw New System.Runtime.InteropServices.COMException("Subscript out of range")
-                End If
-                Return m_App.WorkbookList(CInt(Index) - 1)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return m_App.WorkbookList.ToList().GetEnumerator()
         End Function
     End Class
 
@@ -350,10 +329,11 @@ Namespace Microsoft.Office.Interop.Excel
     End Class
 
     Public Class Sheets
-        Implements IEnumerable
+        Inherits ItemList(Of Worksheet)
         Private ReadOnly m_Book As Workbook
 
         Friend Sub New(ByVal book As Workbook)
+            MyBase.New(book.SheetList, Function(ws) ws.Name, StringComparison.OrdinalIgnoreCase)
             m_Book = book
         End Sub
 
@@ -375,35 +355,14 @@ Namespace Microsoft.Office.Interop.Excel
             ws.Activate()
             Return ws
         End Function
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return m_Book.SheetList.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal Index As Object) As Worksheet
-            Get
-                If TypeOf Index Is String Then
-                    For Each ws As Worksheet In m_Book.SheetList
-                        If String.Equals(ws.Name, CStr(Index), StringComparison.OrdinalIgnoreCase) Then Return ws
-                    Next
-                    Throw New System.Runtime.InteropServices.COMException("Subscript out of range")
-                End If
-                Return m_Book.SheetList(CInt(Index) - 1)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return m_Book.SheetList.ToList().GetEnumerator()
-        End Function
     End Class
 
     Public Class Names
-        Implements IEnumerable
+        Inherits ItemList(Of Name)
         Private ReadOnly m_Book As Workbook
 
         Friend Sub New(ByVal book As Workbook)
+            MyBase.New(book.NameList, Function(n) n.Name, StringComparison.OrdinalIgnoreCase)
             m_Book = book
         End Sub
 
@@ -413,23 +372,6 @@ Namespace Microsoft.Office.Interop.Excel
             m_Book.NameList.RemoveAll(Function(x) String.Equals(x.Name, Name, StringComparison.OrdinalIgnoreCase))
             m_Book.NameList.Add(n)
             Return n
-        End Function
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return m_Book.NameList.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal Index As Object) As Name
-            Get
-                If TypeOf Index Is String Then Return m_Book.NameList.First(Function(x) String.Equals(x.Name, CStr(Index), StringComparison.OrdinalIgnoreCase))
-                Return m_Book.NameList(CInt(Index) - 1)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return m_Book.NameList.ToList().GetEnumerator()
         End Function
     End Class
 
@@ -474,10 +416,11 @@ Namespace Microsoft.Office.Interop.Excel
     End Class
 
     Public Class Styles
-        Implements IEnumerable
+        Inherits ItemList(Of Style)
         Private ReadOnly m_Book As _Workbook
 
         Friend Sub New(ByVal book As _Workbook)
+            MyBase.New(book.StyleList, Function(s) s.Name)
             m_Book = book
         End Sub
 
@@ -485,23 +428,6 @@ Namespace Microsoft.Office.Interop.Excel
             Dim s As New Style(m_Book, Name, False)
             m_Book.StyleList.Add(s)
             Return s
-        End Function
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return m_Book.StyleList.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal Index As Object) As Style
-            Get
-                If TypeOf Index Is String Then Return m_Book.StyleList.First(Function(x) x.Name = CStr(Index))
-                Return m_Book.StyleList(CInt(Index) - 1)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return m_Book.StyleList.ToList().GetEnumerator()
         End Function
     End Class
 

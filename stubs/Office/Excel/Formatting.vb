@@ -78,6 +78,15 @@ Namespace Microsoft.Office.Interop.Excel
         Public Function Contains(ByVal r As Integer, ByVal c As Integer) As Boolean
             Return r >= R1 AndAlso r <= R2 AndAlso c >= C1 AndAlso c <= C2
         End Function
+
+        ''' The keys of the block's cells, row by row.
+        Public Iterator Function Keys() As IEnumerable(Of Long)
+            For r As Integer = R1 To R2
+                For c As Integer = C1 To C2
+                    Yield CellKey(r, c)
+                Next
+            Next
+        End Function
     End Class
 
     Friend Module XlValue
@@ -108,6 +117,21 @@ Namespace Microsoft.Office.Interop.Excel
 
         Public Function IsGiven(ByVal o As Object) As Boolean
             Return o IsNot Nothing AndAlso Not TypeOf o Is System.Reflection.Missing
+        End Function
+
+        ''' The value all values share, or Nothing when they differ (or there are none).
+        Public Function AllSame(Of T)(ByVal values As IEnumerable(Of T)) As Object
+            Dim result As Object = Nothing
+            Dim first As Boolean = True
+            For Each v As T In values
+                If first Then
+                    result = v
+                    first = False
+                ElseIf Not Object.Equals(result, v) Then
+                    Return Nothing
+                End If
+            Next
+            Return result
         End Function
 
         ''' A colour as COM takes it: a System.Drawing.Color or a number, kept as BGR.
@@ -495,21 +519,10 @@ Namespace Microsoft.Office.Interop.Excel
         End Function
 
         Private Function Common(ByVal pick As Func(Of EdgeData, Integer)) As Object
-            Dim result As Object = Nothing
-            Dim first As Boolean = True
-            For Each kv As KeyValuePair(Of Long, Boolean) In Edges()
-                Dim cell As CellData = m_Range.Worksheet.CellAt(kv.Key)
-                Dim e As EdgeData = Nothing
-                If cell IsNot Nothing Then e = If(kv.Value, cell.LeftEdge, cell.TopEdge)
-                Dim v As Integer = pick(e)
-                If first Then
-                    result = v
-                    first = False
-                ElseIf CInt(result) <> v Then
-                    Return Nothing
-                End If
-            Next
-            Return result
+            Return AllSame(Edges().Select(Function(kv)
+                                              Dim cell As CellData = m_Range.Worksheet.CellAt(kv.Key)
+                                              Return pick(If(cell Is Nothing, Nothing, If(kv.Value, cell.LeftEdge, cell.TopEdge)))
+                                          End Function))
         End Function
 
         Private Sub Apply(ByVal change As Func(Of EdgeData, EdgeData))

@@ -83,22 +83,7 @@ Namespace Microsoft.Office.Interop.Excel
 
         ''' The value all cells share, or Nothing when they differ.
         Friend Function Common(Of T)(ByVal pick As Func(Of CellData, T)) As Object
-            Dim result As Object = Nothing
-            Dim first As Boolean = True
-            For Each a As XlRect In ClippedAreas()
-                For r As Integer = a.R1 To a.R2
-                    For c As Integer = a.C1 To a.C2
-                        Dim v As Object = pick(m_Sheet.CellAt(r, c))
-                        If first Then
-                            result = v
-                            first = False
-                        ElseIf Not Object.Equals(result, v) Then
-                            Return Nothing
-                        End If
-                    Next
-                Next
-            Next
-            Return result
+            Return AllSame(ClippedAreas().SelectMany(Function(a) a.Keys()).Select(Function(k) pick(m_Sheet.CellAt(k))))
         End Function
 
         Private Function HasValue(ByVal r As Integer, ByVal c As Integer) As Boolean
@@ -392,18 +377,7 @@ Namespace Microsoft.Office.Interop.Excel
         ''' The width of the range's columns, or Nothing when they differ.
         Public Property ColumnWidth As Object
             Get
-                Dim result As Object = Nothing
-                For Each a As XlRect In AreaList
-                    For c As Integer = a.C1 To a.C2
-                        Dim w As Double = m_Sheet.ColumnWidthOf(c)
-                        If result Is Nothing Then
-                            result = w
-                        ElseIf CDbl(result) <> w Then
-                            Return Nothing
-                        End If
-                    Next
-                Next
-                Return result
+                Return AllSame(AreaList.SelectMany(Function(a) Enumerable.Range(a.C1, a.Cols)).Select(Function(c) m_Sheet.ColumnWidthOf(c)))
             End Get
             Set(ByVal value As Object)
                 For Each a As XlRect In AreaList
@@ -415,18 +389,7 @@ Namespace Microsoft.Office.Interop.Excel
         ''' The height of the range's rows, or Nothing when they differ.
         Public Property RowHeight As Object
             Get
-                Dim result As Object = Nothing
-                For Each a As XlRect In ClippedAreas()
-                    For r As Integer = a.R1 To a.R2
-                        Dim h As Double = m_Sheet.RowHeightOf(r)
-                        If result Is Nothing Then
-                            result = h
-                        ElseIf CDbl(result) <> h Then
-                            Return Nothing
-                        End If
-                    Next
-                Next
-                Return result
+                Return AllSame(ClippedAreas().SelectMany(Function(a) Enumerable.Range(a.R1, a.Rows)).Select(Function(r) m_Sheet.RowHeightOf(r)))
             End Get
             Set(ByVal value As Object)
                 For Each a As XlRect In AreaList
@@ -455,18 +418,19 @@ Namespace Microsoft.Office.Interop.Excel
         End Sub
 
         Public Sub Copy(Optional ByVal Destination As Object = Nothing)
-            If IsGiven(Destination) Then
-                m_Sheet.Book.App.CopyBlock(Me, DirectCast(Destination, Range), XlPasteType.xlPasteAll, False, False, False)
-            Else
-                m_Sheet.Book.App.SetClip(Me, False)
-            End If
+            CopyOrCut(Destination, False)
         End Sub
 
         Public Sub Cut(Optional ByVal Destination As Object = Nothing)
-            If IsGiven(Destination) Then
-                m_Sheet.Book.App.CopyBlock(Me, DirectCast(Destination, Range), XlPasteType.xlPasteAll, False, False, True)
+            CopyOrCut(Destination, True)
+        End Sub
+
+        ''' Copies (or moves) the range to Destination, or leaves it waiting to be pasted.
+        Private Sub CopyOrCut(ByVal destination As Object, ByVal cut As Boolean)
+            If IsGiven(destination) Then
+                m_Sheet.Book.App.CopyBlock(Me, DirectCast(destination, Range), XlPasteType.xlPasteAll, False, False, cut)
             Else
-                m_Sheet.Book.App.SetClip(Me, True)
+                m_Sheet.Book.App.SetClip(Me, cut)
             End If
         End Sub
 
@@ -695,30 +659,11 @@ Namespace Microsoft.Office.Interop.Excel
     End Class
 
     Public Class Areas
-        Implements IEnumerable
-        Private ReadOnly m_List As New List(Of Range)
+        Inherits ItemList(Of Range)
 
         Friend Sub New(ByVal sheet As Worksheet, ByVal areas As List(Of XlRect))
-            For Each a As XlRect In areas
-                m_List.Add(New Range(sheet, a.Clone()))
-            Next
+            MyBase.New(areas.Select(Function(a) New Range(sheet, a.Clone())).ToList())
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return m_List.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal Index As Integer) As Range
-            Get
-                Return m_List(Index - 1)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return m_List.GetEnumerator()
-        End Function
     End Class
 
 End Namespace

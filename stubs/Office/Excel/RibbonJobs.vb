@@ -67,22 +67,22 @@ Namespace Microsoft.Office.Interop.Excel
                     If data.TopEdge IsNot Nothing Then e.SetAttribute("top", EdgeText(data.TopEdge))
                 Next
                 Dim rc As CellData = sheet.CellAt(r, a.C2 + 1)
-                If rc IsNot Nothing AndAlso rc.LeftEdge IsNot Nothing Then
-                    Dim e As XmlElement = root.AppendChild(doc.CreateElement("Right"))
-                    e.SetAttribute("r", (r - a.R1 + 1).ToString())
-                    e.SetAttribute("edge", EdgeText(rc.LeftEdge))
-                End If
+                If rc IsNot Nothing Then AddOuterEdge(root, "Right", "r", r - a.R1 + 1, rc.LeftEdge)
             Next
             For c As Integer = a.C1 To a.C2
                 Dim bc As CellData = sheet.CellAt(a.R2 + 1, c)
-                If bc IsNot Nothing AndAlso bc.TopEdge IsNot Nothing Then
-                    Dim e As XmlElement = root.AppendChild(doc.CreateElement("Bottom"))
-                    e.SetAttribute("c", (c - a.C1 + 1).ToString())
-                    e.SetAttribute("edge", EdgeText(bc.TopEdge))
-                End If
+                If bc IsNot Nothing Then AddOuterEdge(root, "Bottom", "c", c - a.C1 + 1, bc.TopEdge)
             Next
             Return doc
         End Function
+
+        ''' A Right (or Bottom) element for the edge past the block's right (or bottom) side, if it has one.
+        Private Shared Sub AddOuterEdge(ByVal root As XmlElement, ByVal name As String, ByVal at As String, ByVal n As Integer, ByVal edge As EdgeData)
+            If edge Is Nothing Then Return
+            Dim e As XmlElement = root.AppendChild(root.OwnerDocument.CreateElement(name))
+            e.SetAttribute(at, n.ToString())
+            e.SetAttribute("edge", EdgeText(edge))
+        End Sub
 
         ''' Writes the copied block at destination's top-left cell: values, formats or both, as
         ''' pasteType says; returns the block written.

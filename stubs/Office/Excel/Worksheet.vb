@@ -40,14 +40,55 @@ Namespace Microsoft.Office.Interop.Excel
         End Sub
     End Class
 
+    ''' The sizes of a sheet's columns (or rows): each one set, else the size set for them all at once.
+    Friend Class LineSizes
+        Private ReadOnly m_Sizes As New Dictionary(Of Integer, Double)
+        Private ReadOnly m_Last As Integer
+        Private m_All As Double = -1
+
+        Public Sub New(ByVal last As Integer)
+            m_Last = last
+        End Sub
+
+        Public Function SizeOf(ByVal p As Integer, ByVal standard As Double) As Double
+            Dim size As Double
+            If m_Sizes.TryGetValue(p, size) Then Return size
+            Return If(m_All >= 0, m_All, standard)
+        End Function
+
+        Public Sub SetSize(ByVal p1 As Integer, ByVal p2 As Integer, ByVal size As Double)
+            If p1 = 1 AndAlso p2 = m_Last Then
+                m_Sizes.Clear()
+                m_All = size
+            Else
+                For p As Integer = p1 To p2 : m_Sizes(p) = size : Next
+            End If
+        End Sub
+
+        ''' Inserts (count > 0) or deletes (count < 0) lines at position at; the sizes after it move.
+        Public Sub Shift(ByVal at As Integer, ByVal count As Integer)
+            Dim moved As New Dictionary(Of Integer, Double)
+            For Each kv As KeyValuePair(Of Integer, Double) In m_Sizes
+                Dim p As Integer = kv.Key
+                If p >= at Then
+                    If count < 0 AndAlso p < at - count Then Continue For
+                    p += count
+                End If
+                moved(p) = kv.Value
+            Next
+            m_Sizes.Clear()
+            For Each kv As KeyValuePair(Of Integer, Double) In moved
+                m_Sizes(kv.Key) = kv.Value
+            Next
+        End Sub
+    End Class
+
     Partial Public Class Worksheet
         Friend ReadOnly Book As Workbook
         Private m_Name As String
         Private ReadOnly m_Cells As New Dictionary(Of Long, CellData)
-        Private ReadOnly m_ColWidths As New Dictionary(Of Integer, Double)
-        Private ReadOnly m_RowHeights As New Dictionary(Of Integer, Double)
-        Private m_AllColWidth As Double = -1
-        Private m_AllRowHeight As Double = -1
+        Private ReadOnly m_ColWidths As New LineSizes(MaxCols)
+        Private ReadOnly m_RowHeights As New LineSizes(MaxRows)
         Private m_StandardWidth As Double = 8.43
         Friend ReadOnly Ops As New List(Of ShiftOp)
         Friend Selected As New List(Of XlRect) From {New XlRect(1, 1, 1, 1)}
@@ -92,6 +133,14 @@ Namespace Microsoft.Office.Interop.Excel
 
         Friend Function StoredKeys() As List(Of Long)
             Return m_Cells.Keys.ToList()
+        End Function
+
+        ''' The first stored cell (by row, then column) whose data passes test; Nothing when none does.
+        Friend Function FirstCellWhere(ByVal test As Func(Of CellData, Boolean)) As Range
+            For Each k As Long In StoredKeys().OrderBy(Function(x) x)
+                If test(CellAt(k)) Then Return New Range(Me, New XlRect(KeyRow(k), KeyCol(k), KeyRow(k), KeyCol(k)))
+            Next
+            Return Nothing
         End Function
 
         ''' The block spanned by the cells that hold values, or Nothing on an empty sheet.
@@ -150,54 +199,26 @@ Namespace Microsoft.Office.Interop.Excel
                 Next
             End If
             Dim whole As Boolean = lo = 1 AndAlso hi >= If(byRows, MaxCols, MaxRows)
-            If whole Then ShiftSizes(If(byRows, m_RowHeights, m_ColWidths), at, count)
+            If whole Then
+                If byRows Then m_RowHeights.Shift(at, count) Else m_ColWidths.Shift(at, count)
+            End If
             Ops.Add(New ShiftOp With {.ByRows = byRows, .At = at, .Count = count, .Lo = lo, .Hi = hi})
         End Sub
 
-        Private Shared Sub ShiftSizes(ByVal sizes As Dictionary(Of Integer, Double), ByVal at As Integer, ByVal count As Integer)
-            Dim moved As New Dictionary(Of Integer, Double)
-            For Each kv As KeyValuePair(Of Integer, Double) In sizes
-                Dim p As Integer = kv.Key
-                If p >= at Then
-                    If count < 0 AndAlso p < at - count Then Continue For
-                    p += count
-                End If
-                moved(p) = kv.Value
-            Next
-            sizes.Clear()
-            For Each kv As KeyValuePair(Of Integer, Double) In moved
-                sizes(kv.Key) = kv.Value
-            Next
-        End Sub
-
         Friend Function ColumnWidthOf(ByVal c As Integer) As Double
-            Dim w As Double
-            If m_ColWidths.TryGetValue(c, w) Then Return w
-            Return If(m_AllColWidth >= 0, m_AllColWidth, m_StandardWidth)
+            Return m_ColWidths.SizeOf(c, m_StandardWidth)
         End Function
 
         Friend Sub SetColumnWidth(ByVal c1 As Integer, ByVal c2 As Integer, ByVal w As Double)
-            If c1 = 1 AndAlso c2 = MaxCols Then
-                m_ColWidths.Clear()
-                m_AllColWidth = w
-            Else
-                For c As Integer = c1 To c2 : m_ColWidths(c) = w : Next
-            End If
+            m_ColWidths.SetSize(c1, c2, w)
         End Sub
 
         Friend Function RowHeightOf(ByVal r As Integer) As Double
-            Dim h As Double
-            If m_RowHeights.TryGetValue(r, h) Then Return h
-            Return If(m_AllRowHeight >= 0, m_AllRowHeight, StandardHeight)
+            Return m_RowHeights.SizeOf(r, StandardHeight)
         End Function
 
         Friend Sub SetRowHeight(ByVal r1 As Integer, ByVal r2 As Integer, ByVal h As Double)
-            If r1 = 1 AndAlso r2 = MaxRows Then
-                m_RowHeights.Clear()
-                m_AllRowHeight = h
-            Else
-                For r As Integer = r1 To r2 : m_RowHeights(r) = h : Next
-            End If
+            m_RowHeights.SetSize(r1, r2, h)
         End Sub
 
         Friend Function IsActive() As Boolean
@@ -370,31 +391,15 @@ Namespace Microsoft.Office.Interop.Excel
     End Class
 
     Public Class Comments
-        Implements IEnumerable
-        Private ReadOnly m_List As New List(Of Comment)
+        Inherits ItemList(Of Comment)
 
         Friend Sub New(ByVal sheet As Worksheet)
+            MyBase.New(New List(Of Comment))
             For Each k As Long In sheet.StoredKeys().OrderBy(Function(x) x)
                 Dim c As CellData = sheet.CellAt(k)
-                If c.Comment IsNot Nothing Then m_List.Add(c.Comment)
+                If c.Comment IsNot Nothing Then Items().Add(c.Comment)
             Next
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return m_List.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal Index As Integer) As Comment
-            Get
-                Return m_List(Index - 1)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return m_List.GetEnumerator()
-        End Function
     End Class
 
     Public Class Comment
@@ -409,12 +414,7 @@ Namespace Microsoft.Office.Interop.Excel
         ''' The cell the comment is attached to.
         Public ReadOnly Property Parent As Object
             Get
-                For Each k As Long In Sheet.StoredKeys()
-                    If Sheet.CellAt(k).Comment Is Me Then
-                        Return New Range(Sheet, New XlRect(KeyRow(k), KeyCol(k), KeyRow(k), KeyCol(k)))
-                    End If
-                Next
-                Return Nothing
+                Return Sheet.FirstCellWhere(Function(c) c.Comment Is Me)
             End Get
         End Property
 
@@ -425,14 +425,15 @@ Namespace Microsoft.Office.Interop.Excel
     End Class
 
     Public Class Hyperlinks
-        Implements IEnumerable
+        Inherits ItemList(Of Hyperlink)
         Private ReadOnly m_Scope As Range
 
         Friend Sub New(ByVal scope As Range)
+            MyBase.New(Nothing)
             m_Scope = scope
         End Sub
 
-        Private Function Found() As List(Of Hyperlink)
+        Friend Overrides Function Items() As List(Of Hyperlink)
             Dim list As New List(Of Hyperlink)
             Dim sheet As Worksheet = m_Scope.Worksheet
             For Each k As Long In sheet.StoredKeys().OrderBy(Function(x) x)
@@ -460,27 +461,11 @@ Namespace Microsoft.Office.Interop.Excel
             Return link
         End Function
 
-        Public ReadOnly Property Count As Integer
-            Get
-                Return Found().Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal Index As Object) As Hyperlink
-            Get
-                Return Found()(CInt(Index) - 1)
-            End Get
-        End Property
-
         Public Sub Delete()
-            For Each h As Hyperlink In Found()
+            For Each h As Hyperlink In Items()
                 h.Delete()
             Next
         End Sub
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Found().GetEnumerator()
-        End Function
     End Class
 
     Public Class Hyperlink
@@ -498,12 +483,7 @@ Namespace Microsoft.Office.Interop.Excel
 
         Public ReadOnly Property Range As Range
             Get
-                For Each k As Long In Sheet.StoredKeys().OrderBy(Function(x) x)
-                    If Sheet.CellAt(k).Hyperlink Is Me Then
-                        Return New Range(Sheet, New XlRect(KeyRow(k), KeyCol(k), KeyRow(k), KeyCol(k)))
-                    End If
-                Next
-                Return Nothing
+                Return Sheet.FirstCellWhere(Function(c) c.Hyperlink Is Me)
             End Get
         End Property
 
@@ -529,29 +509,13 @@ Namespace Microsoft.Office.Interop.Excel
     End Class
 
     Partial Public Class Shapes
-        Implements IEnumerable
+        Inherits ItemList(Of Shape)
         Private ReadOnly m_Sheet As Worksheet
 
         Friend Sub New(ByVal sheet As Worksheet)
+            MyBase.New(sheet.ShapeList, Function(s) s.Name)
             m_Sheet = sheet
         End Sub
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return m_Sheet.ShapeList.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal Index As Object) As Shape
-            Get
-                If TypeOf Index Is String Then Return m_Sheet.ShapeList.First(Function(s) s.Name = CStr(Index))
-                Return m_Sheet.ShapeList(CInt(Index) - 1)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return m_Sheet.ShapeList.ToList().GetEnumerator()
-        End Function
     End Class
 
     Partial Public Class Shape
@@ -563,10 +527,11 @@ Namespace Microsoft.Office.Interop.Excel
     End Class
 
     Public Class ChartObjects
-        Implements IEnumerable
+        Inherits ItemList(Of ChartObject)
         Private ReadOnly m_Sheet As Worksheet
 
         Friend Sub New(ByVal sheet As Worksheet)
+            MyBase.New(sheet.ChartList, Function(c) c.Name)
             m_Sheet = sheet
         End Sub
 
@@ -576,23 +541,6 @@ Namespace Microsoft.Office.Interop.Excel
             m_Sheet.ChartList.Add(co)
             m_Sheet.ShapeList.Add(New Shape(name))
             Return co
-        End Function
-
-        Public ReadOnly Property Count As Integer
-            Get
-                Return m_Sheet.ChartList.Count
-            End Get
-        End Property
-
-        Default Public ReadOnly Property Item(ByVal Index As Object) As ChartObject
-            Get
-                If TypeOf Index Is String Then Return m_Sheet.ChartList.First(Function(c) c.Name = CStr(Index))
-                Return m_Sheet.ChartList(CInt(Index) - 1)
-            End Get
-        End Property
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return m_Sheet.ChartList.ToList().GetEnumerator()
         End Function
     End Class
 
