@@ -4,9 +4,6 @@
 ' ThisRibbonCollection. Globals gives the add-in's code the add-in, the factory and the ribbons.
 '------------------------------------------------------------------------------
 
-Option Strict Off
-Option Explicit On
-
 Partial Public NotInheritable Class ThisAddIn
     Inherits Microsoft.Office.Tools.AddInBase
 

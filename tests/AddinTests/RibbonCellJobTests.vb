@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>
 ''' The ribbon's cell jobs, clicked as Excel does on the workbook the tests type into; one test a
 ''' ribbon group, then the rules the jobs rest on.
