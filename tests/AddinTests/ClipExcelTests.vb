@@ -142,6 +142,11 @@ Public Class ClipExcelTests
             frm.tsbtnFromClipboard.PerformClick()
             Assert.Equal(1, frm.dgvParts.Rows.Count)
             Assert.Equal(0, CInt(AddinHost.App.CutCopyMode))
+            Dim book As New XmlDocument()
+            book.Load(CType(Clipboard.GetData("XML Spreadsheet"), MemoryStream))
+            Dim ns As New XmlNamespaceManager(book.NameTable)
+            ns.AddNamespace("ss", "urn:schemas-microsoft-com:office:spreadsheet")
+            Assert.Equal({"108.75", "30"}, {book.SelectSingleNode("//ss:Column/@ss:Width", ns).Value, book.SelectSingleNode("//ss:Row[2]/@ss:Height", ns).Value})
             Assert.DoesNotContain("品名", File.ReadAllText(WhiteboardFile))
             frm.dgvParts.Rows(0).Cells(1).Value = "見積表"
             frm.dgvParts.CurrentCell = frm.dgvParts.Rows(0).Cells(0)
