@@ -115,6 +115,11 @@ Public Module AddinHost
             Return DialogResult.OK
         End If
         If TypeOf dlg Is FileDialog Then
+            ' The folder the dialog shows may not exist (the Desktop of a fresh home, or a folder since
+            ' deleted); Mono then refuses any name, so it is made.
+            Dim view As Object = GetType(FileDialog).GetField("mwfFileView", bf).GetValue(dlg)
+            Dim sShown = CStr(view.GetType().GetProperty("CurrentRealFolder").GetValue(view))
+            If sShown IsNot Nothing Then IO.Directory.CreateDirectory(sShown)
             CType(GetType(FileDialog).GetField("fileNameComboBox", bf).GetValue(dlg), ComboBox).Text = sPath
             CType(GetType(FileDialog).GetField("openSaveButton", bf).GetValue(dlg), Button).PerformClick()
             Return frm.DialogResult

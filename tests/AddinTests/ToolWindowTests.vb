@@ -285,15 +285,20 @@ Public Class ToolWindowTests
     End Sub
 
     <Fact>
-    Public Sub ImageEdit_SelectsTheImageAreaAndSavesItAsPng()
-        ' The picture as 画像ファイル読込み leaves it: one cell a pixel from A1, framed right and below.
-        ' (Loading itself goes through Mono's open dialog, which can't be driven reliably here.)
+    Public Sub ImageEdit_LoadsAFileOneCellPerPixelSelectsItAndSavesItAsPng()
         Dim ws = AddinHost.NewSheet()
-        Dim sOut = TempFile(".png")
-        ws.Range("A1").Interior.Color = Color.Red : ws.Range("B1").Interior.Color = Color.Lime : ws.Range("C1").Interior.Color = Color.Blue
-        ws.Range("A2").Interior.Color = Color.Yellow : ws.Range("C2").Interior.Color = Color.White
-        ws.Range("C1:C2").Borders(Excel.XlBordersIndex.xlEdgeRight).LineStyle = Excel.XlLineStyle.xlContinuous
-        ws.Range("A2:C2").Borders(Excel.XlBordersIndex.xlEdgeBottom).LineStyle = Excel.XlLineStyle.xlContinuous
+        Dim sIn = TempFile(".png"), sOut = TempFile(".png")
+        Using bmp As New Bitmap(3, 2, Imaging.PixelFormat.Format32bppArgb)
+            bmp.SetPixel(0, 0, Color.Red) : bmp.SetPixel(1, 0, Color.Lime) : bmp.SetPixel(2, 0, Color.Blue)
+            bmp.SetPixel(0, 1, Color.Yellow) : bmp.SetPixel(1, 1, Color.Transparent) : bmp.SetPixel(2, 1, Color.White)
+            bmp.Save(sIn, Imaging.ImageFormat.Png)
+        End Using
+        AddinHost.Answering(Sub() AddinHost.Click(AddinHost.Ribbon.btnGraphImageLoad), Function(frm) AddinHost.Choosing(frm, sIn))
+        Assert.Equal(Bgr(Color.Red), CInt(ws.Range("A1").Interior.Color))
+        Assert.Equal(Bgr(Color.Yellow), CInt(ws.Range("A2").Interior.Color))
+        Assert.Equal(CInt(Excel.XlColorIndex.xlColorIndexNone), CInt(ws.Range("B2").Interior.ColorIndex))
+        Assert.Equal(CInt(Excel.XlBorderWeight.xlThick), CInt(ws.Range("C2").Borders(Excel.XlBordersIndex.xlEdgeRight).Weight))
+        Assert.Empty(Application.OpenForms.OfType(Of frmWaitMessage)())
 
         AddinHost.Click(AddinHost.Ribbon.btnGraphRangeSelect)
         Assert.Equal("A1:C2", Addr(AddinHost.App.Selection))
