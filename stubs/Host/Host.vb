@@ -202,17 +202,23 @@ Public Class HostWindow
         End If
     End Function
 
-    Private Function MakeButton(ByVal button As RibbonButton) As Control
-        Dim bLarge As Boolean = (button.ControlSize = Microsoft.Office.Core.RibbonControlSize.RibbonControlSizeLarge)
+    ''' <summary>A flat ribbon button that sizes itself to its text.</summary>
+    Private Function FlatButton(ByVal sText As String) As Button
         Dim btn As New Button()
         btn.FlatStyle = FlatStyle.Flat
         btn.FlatAppearance.BorderSize = 0
         btn.AutoSize = True
         btn.AutoSizeMode = AutoSizeMode.GrowAndShrink
         btn.Margin = New Padding(1)
+        btn.Text = sText
+        Return btn
+    End Function
+
+    Private Function MakeButton(ByVal button As RibbonButton) As Control
+        Dim bLarge As Boolean = (button.ControlSize = Microsoft.Office.Core.RibbonControlSize.RibbonControlSizeLarge)
         ' The label is shown even where the designer hides it (ShowLabel False): the stand-in's
         ' images may be blank, and a button must still be found.
-        btn.Text = button.Label
+        Dim btn As Button = FlatButton(button.Label)
         If button.ShowImage AndAlso button.Image IsNot Nothing Then
             Dim nSize As Integer = If(bLarge, 32, 16)
             btn.Image = New Bitmap(button.Image, nSize, nSize)
@@ -228,13 +234,7 @@ Public Class HostWindow
 
     ''' <summary>A menu: a button that drops down its visible items.</summary>
     Private Function MakeMenu(ByVal menu As RibbonMenu) As Control
-        Dim btn As New Button()
-        btn.FlatStyle = FlatStyle.Flat
-        btn.FlatAppearance.BorderSize = 0
-        btn.AutoSize = True
-        btn.AutoSizeMode = AutoSizeMode.GrowAndShrink
-        btn.Margin = New Padding(1)
-        btn.Text = menu.Label & " ▾"
+        Dim btn As Button = FlatButton(menu.Label & " ▾")
         If menu.ShowImage AndAlso menu.Image IsNot Nothing Then
             btn.Image = New Bitmap(menu.Image, 16, 16)
             btn.TextImageRelation = TextImageRelation.ImageBeforeText

@@ -168,9 +168,8 @@ Namespace Microsoft.Office.Interop.Excel
         ''' Copies (or moves) the first block of source to destination's top-left cell: values,
         ''' formats and borders, comments and links; returns the block written.
         Friend Function CopyBlock(ByVal source As Range, ByVal destination As Range, ByVal pasteType As Integer, ByVal skipBlanks As Boolean, ByVal transpose As Boolean, ByVal cut As Boolean) As Range
-            Dim src As Worksheet = source.Worksheet, dst As Worksheet = destination.Worksheet
+            Dim src As Worksheet = source.Worksheet
             Dim s As XlRect = source.AreaList(0).Clone()
-            Dim d As XlRect = destination.AreaList(0)
             Dim rows As Integer = s.Rows, cols As Integer = s.Cols
             Dim snap(rows - 1, cols - 1) As CellData
             Dim rightEdges(rows - 1) As EdgeData, bottomEdges(cols - 1) As EdgeData
@@ -193,6 +192,16 @@ Namespace Microsoft.Office.Interop.Excel
                     Next
                 Next
             End If
+            Return WriteBlock(destination, snap, rightEdges, bottomEdges, pasteType, skipBlanks, transpose)
+        End Function
+
+        ''' Writes a block of cells (Nothing for an empty one) at destination's top-left cell, with the
+        ''' edges past its right and bottom sides: values, formats or both, as pasteType says; returns
+        ''' the block written.
+        Private Shared Function WriteBlock(ByVal destination As Range, ByVal snap(,) As CellData, ByVal rightEdges() As EdgeData, ByVal bottomEdges() As EdgeData, ByVal pasteType As Integer, ByVal skipBlanks As Boolean, ByVal transpose As Boolean) As Range
+            Dim dst As Worksheet = destination.Worksheet
+            Dim d As XlRect = destination.AreaList(0)
+            Dim rows As Integer = snap.GetLength(0), cols As Integer = snap.GetLength(1)
             Dim outRows As Integer = If(transpose, cols, rows), outCols As Integer = If(transpose, rows, cols)
             For i As Integer = 0 To rows - 1
                 For j As Integer = 0 To cols - 1

@@ -33,7 +33,7 @@ Namespace Microsoft.Office.Interop.Excel
             Dim xs As New List(Of Integer) From {0}, ys As New List(Of Integer) From {0}
             For c As Integer = a.C1 To a.C2
                 If xs(xs.Count - 1) >= MAX_PIXELS Then Exit For
-                xs.Add(xs(xs.Count - 1) + CInt(sheet.ColumnWidthOf(c) * 7 + 5))
+                xs.Add(xs(xs.Count - 1) + CInt(sheet.ColumnPixelsOf(c)))
             Next
             For r As Integer = a.R1 To a.R2
                 If ys(ys.Count - 1) >= MAX_PIXELS Then Exit For

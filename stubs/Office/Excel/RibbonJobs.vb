@@ -51,7 +51,7 @@ Namespace Microsoft.Office.Interop.Excel
             SetSs(table, "ExpandedColumnCount", a.Cols)
             SetSs(table, "ExpandedRowCount", a.Rows)
             For c As Integer = a.C1 To a.C2
-                SetSs(Child(table, "Column"), "Width", (sheet.ColumnWidthOf(c) * 7 + 5) * 0.75)
+                SetSs(Child(table, "Column"), "Width", sheet.ColumnPixelsOf(c) * 0.75)
             Next
             Dim styleIds As New Dictionary(Of String, String)
             For r As Integer = a.R1 To a.R2
@@ -128,17 +128,13 @@ Namespace Microsoft.Office.Interop.Excel
         ''' Writes the copied block at destination's top-left cell: values, formats or both, as
         ''' pasteType says; returns the block written. Column widths and row heights stay as they are.
         Private Shared Function PasteSpreadsheetXml(ByVal root As XmlElement, ByVal destination As Range, ByVal pasteType As Integer) As Range
-            Dim sheet As Worksheet = destination.Worksheet
-            Dim d As XlRect = destination.AreaList(0)
             Dim ns As New XmlNamespaceManager(root.OwnerDocument.NameTable)
             ns.AddNamespace("ss", SS)
             Dim table As XmlElement = root.SelectSingleNode("ss:Worksheet/ss:Table", ns)
-            Dim allRows As Integer = CInt(table.GetAttribute("ExpandedRowCount", SS))
-            Dim allCols As Integer = CInt(table.GetAttribute("ExpandedColumnCount", SS))
-            Dim rows As Integer = Math.Min(allRows, MaxRows - d.R1 + 1)
-            Dim cols As Integer = Math.Min(allCols, MaxCols - d.C1 + 1)
-            Dim copied As New Dictionary(Of Long, CellData)
-            Dim rights As New Dictionary(Of Integer, EdgeData), bottoms As New Dictionary(Of Integer, EdgeData)
+            Dim rows As Integer = CInt(table.GetAttribute("ExpandedRowCount", SS))
+            Dim cols As Integer = CInt(table.GetAttribute("ExpandedColumnCount", SS))
+            Dim cells(rows - 1, cols - 1) As CellData
+            Dim rightEdges(rows - 1) As EdgeData, bottomEdges(cols - 1) As EdgeData
             Dim i As Integer = 0
             For Each row As XmlElement In table.SelectNodes("ss:Row", ns)
                 i = If(row.HasAttribute("Index", SS), CInt(row.GetAttribute("Index", SS)), i + 1)
@@ -146,46 +142,12 @@ Namespace Microsoft.Office.Interop.Excel
                 For Each e As XmlElement In row.SelectNodes("ss:Cell", ns)
                     j = If(e.HasAttribute("Index", SS), CInt(e.GetAttribute("Index", SS)), j + 1)
                     Dim style As XmlElement = root.SelectSingleNode("ss:Styles/ss:Style[@ss:ID='" & e.GetAttribute("StyleID", SS) & "']", ns)
-                    copied(CellKey(i, j)) = CellFrom(e, style, ns)
-                    If j = allCols Then rights(i) = BorderFrom(style, "Right", ns)
-                    If i = allRows Then bottoms(j) = BorderFrom(style, "Bottom", ns)
+                    cells(i - 1, j - 1) = CellFrom(e, style, ns)
+                    If j = cols Then rightEdges(i - 1) = BorderFrom(style, "Right", ns)
+                    If i = rows Then bottomEdges(j - 1) = BorderFrom(style, "Bottom", ns)
                 Next
             Next
-            Dim withValues As Boolean = pasteType <> XlPasteType.xlPasteFormats
-            Dim withFormats As Boolean = pasteType <> XlPasteType.xlPasteValues
-            For i = 1 To rows
-                For j As Integer = 1 To cols
-                    Dim data As CellData = Nothing
-                    If Not copied.TryGetValue(CellKey(i, j), data) Then data = New CellData()
-                    Dim r As Integer = d.R1 + i - 1, c As Integer = d.C1 + j - 1
-                    If withValues AndAlso withFormats Then
-                        sheet.PutCell(r, c, data)
-                    Else
-                        Dim target As CellData = sheet.EnsureCell(r, c)
-                        If withValues Then
-                            target.Value = data.Value
-                            target.Formula = data.Formula
-                        Else
-                            target.CopyFormatFrom(data)
-                            target.LeftEdge = data.LeftEdge
-                            target.TopEdge = data.TopEdge
-                        End If
-                    End If
-                Next
-            Next
-            If withFormats Then
-                For i = 1 To rows
-                    Dim edge As EdgeData = Nothing
-                    rights.TryGetValue(i, edge)
-                    If edge IsNot Nothing OrElse sheet.CellAt(d.R1 + i - 1, d.C1 + cols) IsNot Nothing Then sheet.EnsureCell(d.R1 + i - 1, d.C1 + cols).LeftEdge = edge
-                Next
-                For j As Integer = 1 To cols
-                    Dim edge As EdgeData = Nothing
-                    bottoms.TryGetValue(j, edge)
-                    If edge IsNot Nothing OrElse sheet.CellAt(d.R1 + rows, d.C1 + j - 1) IsNot Nothing Then sheet.EnsureCell(d.R1 + rows, d.C1 + j - 1).TopEdge = edge
-                Next
-            End If
-            Return New Range(sheet, New XlRect(d.R1, d.C1, d.R1 + rows - 1, d.C1 + cols - 1))
+            Return WriteBlock(destination, cells, rightEdges, bottomEdges, pasteType, False, False)
         End Function
 
         Private Shared Function CellFrom(ByVal e As XmlElement, ByVal style As XmlElement, ByVal ns As XmlNamespaceManager) As CellData

@@ -29,7 +29,7 @@ Namespace Microsoft.Office.Interop.Excel
         ''' The top-left corner of the active cell in points.
         Friend Function ActiveCellCorner() As PointF
             Dim x As Double = 0, y As Double = 0
-            For c As Integer = 1 To ActiveCol - 1 : x += (ColumnWidthOf(c) * 7 + 5) * 0.75 : Next
+            For c As Integer = 1 To ActiveCol - 1 : x += ColumnPixelsOf(c) * 0.75 : Next
             For r As Integer = 1 To ActiveRow - 1 : y += RowHeightOf(r) : Next
             Return New PointF(CSng(x), CSng(y))
         End Function

@@ -209,6 +209,11 @@ Namespace Microsoft.Office.Interop.Excel
             Return m_ColWidths.SizeOf(c, m_StandardWidth)
         End Function
 
+        ''' A column's width in pixels, as Excel shows it: ColumnWidth * 7 + 5 (at 96 dpi, 0.75 point a pixel).
+        Friend Function ColumnPixelsOf(ByVal c As Integer) As Double
+            Return ColumnWidthOf(c) * 7 + 5
+        End Function
+
         Friend Sub SetColumnWidth(ByVal c1 As Integer, ByVal c2 As Integer, ByVal w As Double)
             m_ColWidths.SetSize(c1, c2, w)
         End Sub
