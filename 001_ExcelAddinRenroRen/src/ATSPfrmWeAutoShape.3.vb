@@ -890,7 +890,7 @@ Partial Public Class ATSPfrmWeAutoShape
 
         ' The destination keeps the source file name, so a paste into another folder can collide
         ' with an existing part.
-        sFileDst = tvFolder.SelectedNode.Tag & "\" & Path.GetFileName(sFileSrc)
+        sFileDst = tvFolder.SelectedNode.Tag & Path.DirectorySeparatorChar & Path.GetFileName(sFileSrc)
 
         '同じフォルダ貼り付けは出来ない
         If sFileSrc = sFileDst Then

@@ -4,10 +4,12 @@
 Public Class frmAboutBox
 
     Private Sub frmAboutBox_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Text = My.Application.Info.Title & " のバージョン情報"
-        lblTitle.Text = My.Application.Info.Title
-        lblVersion.Text = "バージョン " & My.Application.Info.Version.ToString()
-        lblCopyright.Text = My.Application.Info.Copyright
+        ' The add-in's own assembly: My.Application.Info describes the started program when it is a managed one.
+        Dim info As New ApplicationServices.AssemblyInfo(GetType(frmAboutBox).Assembly)
+        Me.Text = info.Title & " のバージョン情報"
+        lblTitle.Text = info.Title
+        lblVersion.Text = "バージョン " & info.Version.ToString()
+        lblCopyright.Text = info.Copyright
         cAddinUtility.LocateCenter(Me)
     End Sub
 

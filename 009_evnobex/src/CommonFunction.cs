@@ -1,3 +1,4 @@
+using System.ComponentModel;
 using System.Diagnostics;
 
 namespace evnobex
@@ -9,7 +10,15 @@ namespace evnobex
         /// </summary>
         public static void LaunchProgram(string sPath, string sArguments)
         {
-            Process.Start(sPath, sArguments);
+            try
+            {
+                Process.Start(sPath, sArguments);
+            }
+            catch (Win32Exception)
+            {
+                // Mono hands a document or an address to no opener: the system's opener (xdg-open) takes it.
+                Process.Start("xdg-open", "\"" + sPath + "\"");
+            }
         }
     }
 }

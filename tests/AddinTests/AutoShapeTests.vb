@@ -203,6 +203,13 @@ Public Class AutoShapeTests
             Assert.Equal({GetType(ATSPfrmFileOverlap)}, lstAsked.ToArray())
             Assert.Equal(If(answer = DialogResult.OK, {"丸", "赤"}, {"old"}), Tags(Path.Combine(sB, "maru.oasx")))
         Next
+        ' Into its own folder a part is refused, with no overwrite question, and stays as it was.
+        ShowFolder(frm, sA)
+        PickPart(frm, Path.Combine(sA, "maru.oasx"))
+        frm.tsbtnFileCopy.PerformClick()
+        Assert.Empty(AddinHost.Answering(Sub() frm.tsbtnFilePaste.PerformClick()))
+        Assert.Equal("同じフォルダにはコピーできません。", frm.tsslMessage.Text)
+        Assert.Equal({"丸", "赤"}, Tags(Path.Combine(sA, "maru.oasx")))
         ShowFolder(frm, sA)
         PickPart(frm, Path.Combine(sA, "kaku.oasx"))
         frm.tsbtnFileCut.PerformClick()

@@ -156,7 +156,10 @@ Public Class RibbonCellJobTests
         Assert.Equal("abc", Converted(ws, "a" & vbLf & "b" & vbCrLf & "c", rb.btnStringRemoveCRLF))
         Assert.Equal("abc", Converted(ws, "AbC", rb.btnStringToLower))
         Assert.Equal("ABC", Converted(ws, "AbC", rb.btnStringToUpper))
-        Assert.Equal("ａ１あいう", Converted(ws, "a1アイウ", rb.btnStringToHiragana))
+        For Each sText In {"カタカナ", "ｶﾀｶﾅ"}
+            Assert.Equal("かたかな", Converted(ws, sText, rb.btnStringToHiragana))
+        Next
+        Assert.Equal("ａｂｃ", Converted(ws, "abc", rb.btnStringToHiragana))
         Assert.Equal("aアイウ", Converted(ws, "aあいう", rb.btnStringToKatakana))
         Assert.Equal("AB1ｱ ", Converted(ws, "ＡＢ１ア" & ChrW(12288), rb.btnStringToHankaku))
         Assert.Equal("ＡＢ１ア　", Converted(ws, "AB1ｱ ", rb.btnStringToZenkaku))
@@ -248,43 +251,74 @@ Public Class RibbonCellJobTests
         End Try
     End Sub
 
+    Private Declare Function dup Lib "libc" (ByVal fd As Integer) As Integer
+    Private Declare Function dup2 Lib "libc" (ByVal fd As Integer, ByVal fd2 As Integer) As Integer
+
+    Private Shared Sub WaitUntil(ByVal done As Func(Of Boolean))
+        Dim dLimit = Now.AddSeconds(10)
+        While Not done() AndAlso Now < dLimit
+            Threading.Thread.Sleep(50)
+        End While
+    End Sub
+
     <Fact>
     Public Sub OtherTools_ExplorerDisplay_AndAbout()
         Dim rb = AddinHost.Ribbon
         Dim ws = AddinHost.NewSheet()
-        ' A path is shown with EXPLORER.EXE, which Linux does not have.
-        Dim sFile = Path.GetTempFileName()
-        Try
-            ws.Range("A1").Value2 = sFile
-            Assert.Throws(Of ComponentModel.Win32Exception)(Sub() AddinHost.Click(rb.btnExplorerDisplay))
-        Finally
-            File.Delete(sFile)
-        End Try
-
-        ' Anything else is started as a program (found on PATH here).
         Dim sDir = Path.Combine(Path.GetTempPath(), "launch" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(sDir)
-        Dim sMark = Path.Combine(sDir, "launched")
         Dim sOldPath = Environment.GetEnvironmentVariable("PATH")
+        Dim sExplorer = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "..", "stubs", "Explorer"))
         Try
+            Environment.SetEnvironmentVariable("PATH", sExplorer & ":" & sDir & ":" & sOldPath)
+            ' A path goes to EXPLORER.EXE, whose listing on standard output (this process's, here a
+            ' file) shows its folder with the item selected.
+            Dim sFile = Path.Combine(sDir, "shown.txt")
+            File.WriteAllText(sFile, "")
+            ws.Range("A1").Value2 = sFile
+            Dim sListing = Path.Combine(sDir, "listing")
+            Dim nStdout = dup(1)
+            Using fs As New FileStream(sListing, FileMode.Create)
+                dup2(CInt(fs.SafeFileHandle.DangerousGetHandle()), 1)
+            End Using
+            Try
+                AddinHost.Click(rb.btnExplorerDisplay)
+                WaitUntil(Function() File.ReadAllText(sListing).Contains("> shown.txt"))
+            Finally
+                dup2(nStdout, 1)
+            End Try
+            Assert.StartsWith(sDir & vbLf, File.ReadAllText(sListing))
+            Assert.Contains(vbLf & "> shown.txt" & vbLf, File.ReadAllText(sListing))
+
+            ' A program is started by name (found on PATH), an address goes to the system's opener,
+            ' which hands it to BROWSER.
+            Dim sMark = Path.Combine(sDir, "launched")
             File.WriteAllText(Path.Combine(sDir, "cell-job-mark"), "#!/bin/sh" & vbLf & "touch '" & sMark & "'" & vbLf)
-            Process.Start("chmod", "+x " & Path.Combine(sDir, "cell-job-mark")).WaitForExit()
-            Environment.SetEnvironmentVariable("PATH", sDir & ":" & sOldPath)
+            File.WriteAllText(Path.Combine(sDir, "browser"), "#!/bin/sh" & vbLf & "echo ""$1"" > '" & sMark & "'" & vbLf)
+            Process.Start("chmod", "+x " & Path.Combine(sDir, "cell-job-mark") & " " & Path.Combine(sDir, "browser")).WaitForExit()
             ws.Range("A1").Value2 = "cell-job-mark"
             AddinHost.Click(rb.btnExplorerDisplay)
-            Dim dLimit = Now.AddSeconds(10)
-            While Not File.Exists(sMark) AndAlso Now < dLimit
-                Threading.Thread.Sleep(50)
-            End While
+            WaitUntil(Function() File.Exists(sMark))
             Assert.True(File.Exists(sMark))
+            File.Delete(sMark)
+            Environment.SetEnvironmentVariable("BROWSER", Path.Combine(sDir, "browser"))
+            ws.Range("A1").Value2 = "https://example.invalid/page?q=1"
+            AddinHost.Click(rb.btnExplorerDisplay)
+            WaitUntil(Function() File.Exists(sMark) AndAlso File.ReadAllText(sMark) <> "")
+            Assert.Equal("https://example.invalid/page?q=1" & vbLf, File.ReadAllText(sMark))
         Finally
             Environment.SetEnvironmentVariable("PATH", sOldPath)
+            Environment.SetEnvironmentVariable("BROWSER", Nothing)
             Directory.Delete(sDir, True)
         End Try
 
-        Dim lstSeen = Answering(Sub() AddinHost.Click(rb.btnAbout))
-        Assert.Single(lstSeen)
-        Assert.EndsWith("のバージョン情報", lstSeen(0))
+        Dim lstTexts As New List(Of String)
+        Answering(Sub() AddinHost.Click(rb.btnAbout), Function(f)
+                                                          Dim about = CType(f, frmAboutBox)
+                                                          lstTexts.AddRange({about.Text, about.lblTitle.Text, about.lblVersion.Text})
+                                                          Return DialogResult.OK
+                                                      End Function)
+        Assert.Equal({"ExcelAddinRenroRen のバージョン情報", "ExcelAddinRenroRen", "バージョン 1.0.0.0"}, lstTexts.ToArray())
     End Sub
 
     <Fact>

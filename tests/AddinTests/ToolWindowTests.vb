@@ -324,21 +324,25 @@ Public Class ToolWindowTests
     End Sub
 
     <Fact>
-    Public Sub ImageEdit_CopiesTheCellsToTheClipboardAsABitmap()
+    Public Sub ImageEdit_CopiesTheCellsAsAnImageThatPastePaintsOnANewSheet()
         Dim ws = AddinHost.NewSheet()
         ws.Range("A1").Interior.Color = Color.FromArgb(10, 20, 30)
         ws.Range("B1").Interior.Color = Color.FromArgb(40, 50, 60)
         ws.Range("A1:C1").Borders(Excel.XlBordersIndex.xlEdgeRight).LineStyle = Excel.XlLineStyle.xlContinuous
         ws.Range("A1:C1").Borders(Excel.XlBordersIndex.xlEdgeBottom).LineStyle = Excel.XlLineStyle.xlContinuous
+        AddinHost.Click(AddinHost.Ribbon.btnGraphRangeSelect)
+        Assert.Equal("A1:C1", Addr(AddinHost.App.Selection))
         AddinHost.Click(AddinHost.Ribbon.btnGraphClipboardImageCopy)
-        Assert.True(Clipboard.ContainsImage())
-        ' Mono's X11 clipboard keeps the bitmap but hands none back (GetImage gives Nothing), so the
-        ' one it keeps is read.
-        Dim store As Object = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11").GetField("Clipboard", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
-        Dim bmp = CType(store.GetType().GetMethod("GetImage").Invoke(store, Nothing), Bitmap)
-        Assert.Equal(New Size(3, 1), bmp.Size)
-        Assert.Equal(Color.FromArgb(40, 50, 60).ToArgb(), bmp.GetPixel(1, 0).ToArgb())
-        Assert.Equal(0, bmp.GetPixel(2, 0).A)
+
+        Dim wsNew = AddinHost.NewSheet()
+        AddinHost.Click(AddinHost.Ribbon.btnGraphClipboardImagePaste)
+        Assert.Equal(Bgr(Color.FromArgb(10, 20, 30)), CInt(wsNew.Range("A1").Interior.Color))
+        Assert.Equal(Bgr(Color.FromArgb(40, 50, 60)), CInt(wsNew.Range("B1").Interior.Color))
+        ' The image ends at C1 (its last, unpainted pixel): nothing is painted past it.
+        Assert.Equal(CInt(Excel.XlBorderWeight.xlThick), CInt(wsNew.Range("C1").Borders(Excel.XlBordersIndex.xlEdgeRight).Weight))
+        For Each sCell In {"C1", "D1", "A2"}
+            Assert.Equal(CInt(Excel.XlColorIndex.xlColorIndexNone), CInt(wsNew.Range(sCell).Interior.ColorIndex))
+        Next
     End Sub
 
     <Fact>
