@@ -142,14 +142,7 @@ Partial Public Class ATSPfrmWeAutoShape
             nCount += 1
         Next
         g.Dispose()
-        If bClipboard Then
-            ' Mono's clipboard keeps no bitmap, so the sheet also goes as PNG, as Office puts one.
-            Dim dobj As New DataObject(DataFormats.Bitmap, ThumbnailImg)
-            Dim png As New IO.MemoryStream()
-            ThumbnailImg.Save(png, Imaging.ImageFormat.Png)
-            dobj.SetData("PNG", png)
-            Clipboard.SetDataObject(dobj, True)
-        End If
+        If bClipboard Then cAddinUtility.SetClipboardImage(ThumbnailImg)
         If bSave Then
             Try
                 ThumbnailImg.Save(sFileName, Imaging.ImageFormat.Png)
@@ -500,8 +493,7 @@ Partial Public Class ATSPfrmWeAutoShape
 
         Dim dobj As IDataObject = Clipboard.GetDataObject
         Dim img As Bitmap = Clipboard.GetImage
-        ' Mono's clipboard keeps no bitmap; the PNG that Office also puts there is read instead.
-        If img Is Nothing AndAlso dobj.GetDataPresent("PNG") Then img = New Bitmap(CType(dobj.GetData("PNG"), IO.MemoryStream))
+        If img Is Nothing Then img = cAddinUtility.ClipboardPng()
         If img Is Nothing Then
             retData.Code = -1
             Return retData

@@ -613,8 +613,7 @@ lblEnd:
         evnobexReturns.Value = Nothing
 
         Dim bm As Bitmap = Clipboard.GetImage()
-        ' Mono's clipboard keeps no bitmap; the PNG that Excel also puts there is read instead.
-        If bm Is Nothing AndAlso Clipboard.ContainsData("PNG") Then bm = New Bitmap(CType(Clipboard.GetData("PNG"), IO.MemoryStream))
+        If bm Is Nothing Then bm = cAddinUtility.ClipboardPng()
         If bm Is Nothing Then
             evnobexReturns.Code = 100
             Return evnobexReturns

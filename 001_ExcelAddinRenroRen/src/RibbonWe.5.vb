@@ -294,8 +294,7 @@ Partial Public Class RibbonWe
     Private Sub btnClipboardImagePaste_Click(sender As System.Object, e As RibbonControlEventArgs) Handles btnGraphClipboardImagePaste.Click
 
         Dim bmp As Bitmap = System.Windows.Forms.Clipboard.GetImage
-        ' Mono's clipboard keeps no bitmap; the PNG put beside it is read instead.
-        If bmp Is Nothing AndAlso System.Windows.Forms.Clipboard.ContainsData("PNG") Then bmp = New Bitmap(CType(System.Windows.Forms.Clipboard.GetData("PNG"), IO.MemoryStream))
+        If bmp Is Nothing Then bmp = cAddinUtility.ClipboardPng()
         If bmp Is Nothing Then Exit Sub
 
         RulerLoadImage(bmp)
@@ -456,12 +455,7 @@ Partial Public Class RibbonWe
         ' A nonzero code leaves the clipboard untouched.
         If val.Code <> 0 Then Exit Sub
 
-        ' Mono's clipboard keeps no bitmap, so the image also goes as PNG, as Office puts one.
-        Dim dobj As New System.Windows.Forms.DataObject(System.Windows.Forms.DataFormats.Bitmap, val.Value)
-        Dim png As New IO.MemoryStream()
-        CType(val.Value, System.Drawing.Bitmap).Save(png, ImageFormat.Png)
-        dobj.SetData("PNG", png)
-        System.Windows.Forms.Clipboard.SetDataObject(dobj, True)
+        cAddinUtility.SetClipboardImage(CType(val.Value, System.Drawing.Bitmap))
     End Sub
 
     Private Sub btnSaveImageFromRuler_Click(sender As System.Object, e As RibbonControlEventArgs) Handles btnGraphImageSave.Click

@@ -25,4 +25,23 @@ Public Class cAddinUtility
         Return sPrefix & sName
     End Function
 
+    ''' <summary>
+    ''' 画像をクリップボードに置く。Mono のクリップボードはビットマップを保持しないので、Office と同じく PNG も置く
+    ''' </summary>
+    Public Shared Sub SetClipboardImage(ByVal bmp As Bitmap)
+        Dim dobj As New DataObject(DataFormats.Bitmap, bmp)
+        Dim png As New IO.MemoryStream()
+        bmp.Save(png, Imaging.ImageFormat.Png)
+        dobj.SetData("PNG", png)
+        Clipboard.SetDataObject(dobj, True)
+    End Sub
+
+    ''' <summary>
+    ''' クリップボードのビットマップの横に置かれた PNG（Mono では GetImage が Nothing のとき、こちらを読む）。無ければ Nothing
+    ''' </summary>
+    Public Shared Function ClipboardPng() As Bitmap
+        If Not Clipboard.ContainsData("PNG") Then Return Nothing
+        Return New Bitmap(CType(Clipboard.GetData("PNG"), IO.MemoryStream))
+    End Function
+
 End Class

@@ -36,6 +36,16 @@ Public Module AddinHost
         Return ws
     End Function
 
+    ''' <summary>Lets the windows' events (a folder watcher's among them) run until cond holds, five seconds at most.</summary>
+    Public Function WaitFor(ByVal cond As Func(Of Boolean)) As Boolean
+        Dim sw = Diagnostics.Stopwatch.StartNew()
+        While Not cond() AndAlso sw.ElapsedMilliseconds < 5000
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        Return cond()
+    End Function
+
     ''' <summary>Raises a ribbon button's Click, as Excel does.</summary>
     Public Sub Click(ByVal button As RibbonButton)
         button.PerformClick()

@@ -345,16 +345,6 @@ Public Class AutoShapeTests
         Assert.Equal({sInstalled}, frm.tscbxFont.Items.Cast(Of String).ToArray())
     End Sub
 
-    ''' <summary>Lets the window's events (the folder watcher's among them) run until cond holds, five seconds at most.</summary>
-    Private Shared Function WaitFor(ByVal cond As Func(Of Boolean)) As Boolean
-        Dim sw = Diagnostics.Stopwatch.StartNew()
-        While Not cond() AndAlso sw.ElapsedMilliseconds < 5000
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
-        Return cond()
-    End Function
-
     Private Function Setting(ByVal sName As String) As String
         Return New evnobexSettings(Path.Combine(m_sDataPath, "SystemSettingsAutoShape.xml")).GetValue(sName)
     End Function

@@ -30,14 +30,6 @@ Public Class ClipExcelTests
         End While
     End Sub
 
-    ''' <summary>Lets the folder watcher's events reach the window until the tree shows what is asked.</summary>
-    Private Shared Sub WaitFor(ByVal done As Func(Of Boolean))
-        Dim sw = Diagnostics.Stopwatch.StartNew()
-        While Not done() AndAlso sw.ElapsedMilliseconds < 5000
-            Pump(20)
-        End While
-    End Sub
-
     Private Shared Function OpenClipExcel() As CLEXfrmClipExcel
         AddinHost.Click(AddinHost.Ribbon.btnWeClipExcel)
         Pump()

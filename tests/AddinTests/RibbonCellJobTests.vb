@@ -254,13 +254,6 @@ Public Class RibbonCellJobTests
     Private Declare Function dup Lib "libc" (ByVal fd As Integer) As Integer
     Private Declare Function dup2 Lib "libc" (ByVal fd As Integer, ByVal fd2 As Integer) As Integer
 
-    Private Shared Sub WaitUntil(ByVal done As Func(Of Boolean))
-        Dim dLimit = Now.AddSeconds(10)
-        While Not done() AndAlso Now < dLimit
-            Threading.Thread.Sleep(50)
-        End While
-    End Sub
-
     <Fact>
     Public Sub OtherTools_ExplorerDisplay_AndAbout()
         Dim rb = AddinHost.Ribbon
@@ -283,7 +276,7 @@ Public Class RibbonCellJobTests
             End Using
             Try
                 AddinHost.Click(rb.btnExplorerDisplay)
-                WaitUntil(Function() File.ReadAllText(sListing).Contains("> shown.txt"))
+                WaitFor(Function() File.ReadAllText(sListing).Contains("> shown.txt"))
             Finally
                 dup2(nStdout, 1)
             End Try
@@ -298,13 +291,12 @@ Public Class RibbonCellJobTests
             Process.Start("chmod", "+x " & Path.Combine(sDir, "cell-job-mark") & " " & Path.Combine(sDir, "browser")).WaitForExit()
             ws.Range("A1").Value2 = "cell-job-mark"
             AddinHost.Click(rb.btnExplorerDisplay)
-            WaitUntil(Function() File.Exists(sMark))
-            Assert.True(File.Exists(sMark))
+            Assert.True(WaitFor(Function() File.Exists(sMark)))
             File.Delete(sMark)
             Environment.SetEnvironmentVariable("BROWSER", Path.Combine(sDir, "browser"))
             ws.Range("A1").Value2 = "https://example.invalid/page?q=1"
             AddinHost.Click(rb.btnExplorerDisplay)
-            WaitUntil(Function() File.Exists(sMark) AndAlso File.ReadAllText(sMark) <> "")
+            WaitFor(Function() File.Exists(sMark) AndAlso File.ReadAllText(sMark) <> "")
             Assert.Equal("https://example.invalid/page?q=1" & vbLf, File.ReadAllText(sMark))
         Finally
             Environment.SetEnvironmentVariable("PATH", sOldPath)
