@@ -134,7 +134,7 @@ namespace evnobex {
 
                             // An out-of-range index leaves the result list empty instead of
                             // throwing.
-                            if (ent.m_nIndex > htmlElmCollection.Count - 1) {
+                            if (ent.m_nIndex < 0 || ent.m_nIndex > htmlElmCollection.Count - 1) {
                                 break;
                             }
                             htmlXPath(htmlElmCollection[ent.m_nIndex], sXpath_Child, lstElementsFromXPath);
@@ -240,8 +240,21 @@ namespace evnobex {
                     }
                     retObj.AddValue(sXPath_Child);
 
+                    string sRootElm = (nInd > -1) ? sXPath.Substring(1, nInd - 1) : sXPath.Substring(1);
+                    if (!Regex.IsMatch(sRootElm, ".+\\[\\d+\\]$")) {
+                        if ((sRootElm.IndexOf("[") > -1) || (sRootElm.IndexOf("]") > -1)) {
+                            retObj.Code = -1;
+                            retObj.AddErrorMessage("文法エラー。中間要素はタグ名[数字]あるいはタグ名のみである必要があります。");
+                            return retObj;
+                        }
+                    }
+
                 }
 
+            } else {
+                retObj.Code = -1;
+                retObj.AddErrorMessage("文法エラー。");
+                return retObj;
             }
 
 
@@ -326,7 +339,7 @@ namespace evnobex {
 
                     // A bracket index beyond the matching children drops this branch silently, so
                     // no error is raised and nothing is added.
-                    if (ent.m_nIndex > htmlElementCol.Count - 1) {
+                    if (ent.m_nIndex < 0 || ent.m_nIndex > htmlElementCol.Count - 1) {
                         //--無い要素をカウントで指定されるとエラーになる
                         return;
                     }

@@ -54,6 +54,13 @@ Public Class EvnobexTests
     End Sub
 
     <Fact>
+    Public Sub ZalmeBex_PathSyntaxErrorsAreReported()
+        Dim bex As New zalmeBex(Nothing)
+        Assert.Equal(-1, bex.htmlXPathSelect("body/div").Code)
+        Assert.Equal(-1, bex.htmlXPathSelect("/body[x]/div").Code)
+    End Sub
+
+    <Fact>
     Public Sub Returns_CopyFromKeepsEarlierFirstMessage()
         Dim target As New evnobexReturns()
         target.AddErrorMessage("first")
