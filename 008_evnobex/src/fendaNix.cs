@@ -148,8 +148,9 @@ namespace evnobex
                 // parsing.
                 m_xmlDoc.XmlResolver = null;
                 // Round-tripping through OuterXml gives an independent copy; edits here do not
-                // reach the source document. The focus element still points into the old content.
+                // reach the source document. The focus element moves to the new root.
                 m_xmlDoc.LoadXml(xmlDoc.OuterXml);
+                m_xmlElmFocus = m_xmlDoc.DocumentElement;
             }
             catch (System.Exception ex)
             {
@@ -170,6 +171,7 @@ namespace evnobex
             {
                 m_xmlDoc.XmlResolver = null;
                 m_xmlDoc.Load(sXmlFile);
+                m_xmlElmFocus = m_xmlDoc.DocumentElement;
             }
             catch (System.Exception ex)
             {

@@ -48,6 +48,8 @@ Public Class EvnobexTests
             loaded.Load(sFile)
             Dim elm As XmlElement = loaded.xmlDocument.SelectSingleNode("/DOC/Products")
             Assert.Equal("abc", elm.GetAttribute("value"))
+            loaded.AddAttribute("note", "x")
+            Assert.Equal("x", loaded.ElementRoot.GetAttribute("note"))
         Finally
             File.Delete(sFile)
         End Try
