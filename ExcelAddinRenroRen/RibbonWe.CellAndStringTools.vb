@@ -254,7 +254,7 @@ Partial Public Class RibbonWe
         End If
     End Sub
 
-    Private Sub btnCellSelectSameValueColumn_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnCellSelectSameValueRow.Click
+    Private Sub btnCellSelectSameValueRow_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnCellSelectSameValueRow.Click
         Dim objBaseCell As Microsoft.Office.Interop.Excel.Range
         ' Only the top-left cell of the selection is used. An empty base cell selects nothing
         ' new.
@@ -278,7 +278,7 @@ Partial Public Class RibbonWe
         End If
     End Sub
 
-    Private Sub btnCellSelectSameValueRow_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnCellSelectSameValueColumn.Click
+    Private Sub btnCellSelectSameValueColumn_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnCellSelectSameValueColumn.Click
         Dim objBaseCell As Microsoft.Office.Interop.Excel.Range
         objBaseCell = Globals.ThisAddIn.Application.Selection.Item(1, 1)
         If Not objBaseCell.Value2 Is Nothing Then
