@@ -69,8 +69,8 @@ Public Class ToolWindowTests
         Dim frm = OpenWindow(Of frmColorSelecterControl)()
         Dim pal = OpenWindow(Of frmColorSelecter)()
         Try
-            Dim orange = pal.tpColor.Controls.OfType(Of PictureBox).First(Function(p) p.Tag IsNot Nothing AndAlso p.BackColor.ToArgb() = Color.FromArgb(255, 192, 0).ToArgb())
-            MouseDownOn(orange, MouseButtons.Left)
+            Dim orangeSwatch = pal.tpColor.Controls.OfType(Of PictureBox).First(Function(p) p.Tag IsNot Nothing AndAlso p.BackColor.ToArgb() = Color.FromArgb(255, 192, 0).ToArgb())
+            MouseDownOn(orangeSwatch, MouseButtons.Left)
             PressKey(frm, Keys.Control Or Keys.Right)
             Assert.Equal(Bgr(Color.FromArgb(255, 192, 0)), CInt(ws.Range("B2").Interior.Color))
             Assert.Equal("C2", Addr(AddinHost.App.Selection))

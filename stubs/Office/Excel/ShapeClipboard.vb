@@ -112,11 +112,11 @@ Namespace Microsoft.Office.Interop.Excel
 
         ''' The shapes drawn at 96 dpi on white, the group's corner at the picture's corner.
         Private Shared Function Drawing(ByVal root As XmlElement) As Bitmap
-            Dim k As Single = 96.0F / 72.0F
+            Dim pixelsPerPoint As Single = 96.0F / 72.0F
             Dim items = root.SelectNodes("Shape").Cast(Of XmlElement)().Select(Function(e) New With {
                 .Type = CInt(e.GetAttribute("type")),
-                .Box = New RectangleF(XmlConvert.ToSingle(e.GetAttribute("left")) * k, XmlConvert.ToSingle(e.GetAttribute("top")) * k,
-                                      XmlConvert.ToSingle(e.GetAttribute("width")) * k, XmlConvert.ToSingle(e.GetAttribute("height")) * k)}).ToList()
+                .Box = New RectangleF(XmlConvert.ToSingle(e.GetAttribute("left")) * pixelsPerPoint, XmlConvert.ToSingle(e.GetAttribute("top")) * pixelsPerPoint,
+                                      XmlConvert.ToSingle(e.GetAttribute("width")) * pixelsPerPoint, XmlConvert.ToSingle(e.GetAttribute("height")) * pixelsPerPoint)}).ToList()
             Dim bmp As New Bitmap(Math.Max(1, CInt(Math.Ceiling(items.Max(Function(i) i.Box.Right)))), Math.Max(1, CInt(Math.Ceiling(items.Max(Function(i) i.Box.Bottom)))))
             Using g As Graphics = Graphics.FromImage(bmp), br As New SolidBrush(FillColor)
                 g.Clear(Color.White)
