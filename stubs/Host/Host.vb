@@ -347,14 +347,13 @@ Public Class HostWindow
 
     Private Sub cboSheets_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboSheets.SelectedIndexChanged
         If m_bSyncing OrElse cboSheets.SelectedIndex < 0 Then Return
-        CType(m_App.ActiveWorkbook.Worksheets(cboSheets.SelectedIndex + 1), Excel.Worksheet).Activate()
+        m_App.ActiveWorkbook.Worksheets(cboSheets.SelectedIndex + 1).Activate()
         lblStatus.Text = ""
         RefreshSheet()
     End Sub
 
     Private Sub grdSheet_CellValueNeeded(ByVal sender As Object, ByVal e As DataGridViewCellValueEventArgs) Handles grdSheet.CellValueNeeded
-        Dim cell As Excel.Range = Me.ActiveSheet.Cells(e.RowIndex + 1, e.ColumnIndex + 1)
-        e.Value = cell.Value2
+        e.Value = Me.ActiveSheet.Cells(e.RowIndex + 1, e.ColumnIndex + 1).Value2
     End Sub
 
     ''' <summary>Typing in a cell: a number is kept as a Double, other text as it is, nothing clears.</summary>

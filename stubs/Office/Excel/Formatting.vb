@@ -104,7 +104,7 @@ Namespace Microsoft.Office.Interop.Excel
             &H993366, &H333399, &H333333}
 
         Public Function CellKey(ByVal r As Integer, ByVal c As Integer) As Long
-            Return CLng(r) * 32768L + c
+            Return r * 32768L + c
         End Function
 
         Public Function KeyRow(ByVal k As Long) As Integer

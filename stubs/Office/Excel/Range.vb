@@ -64,8 +64,7 @@ Namespace Microsoft.Office.Interop.Excel
                     list.Add(a)
                 Else
                     If ext Is Nothing Then ext = m_Sheet.StoredExtent()
-                    Dim b As New XlRect(a.R1, a.C1, Math.Min(a.R2, Math.Max(ext.R2, a.R1)), Math.Min(a.C2, Math.Max(ext.C2, a.C1)))
-                    list.Add(b)
+                    list.Add(New XlRect(a.R1, a.C1, Math.Min(a.R2, Math.Max(ext.R2, a.R1)), Math.Min(a.C2, Math.Max(ext.C2, a.C1))))
                 End If
             Next
             Return list
@@ -544,7 +543,7 @@ Namespace Microsoft.Office.Interop.Excel
         Private Function Seek(ByVal after As Object, ByVal backward As Boolean) As Range
             Dim app As _Application = m_Sheet.Book.App
             Dim byCols As Boolean = app.FindOrder = XlSearchOrder.xlByColumns
-            Dim order As Func(Of Integer, Integer, Long) = Function(r, c) If(byCols, CLng(c) * 2000000L + r, CLng(r) * 20000L + c)
+            Dim order As Func(Of Integer, Integer, Long) = Function(r, c) If(byCols, c * 2000000L + r, r * 20000L + c)
             Dim what As String = app.FindWhat
             If Not app.FindMatchByte Then what = what.Normalize(System.Text.NormalizationForm.FormKC)
             Dim hits As New List(Of KeyValuePair(Of Long, Long))

@@ -193,8 +193,8 @@ Namespace Microsoft.Office.Interop.Excel
                     Dim before As CellData = If(byRows, CellAt(at - 1, q), CellAt(q, at - 1))
                     If before Is Nothing Then Continue For
                     For p As Integer = at To at + count - 1
-                        Dim n As CellData = If(byRows, EnsureCell(p, q), EnsureCell(q, p))
-                        n.CopyFormatFrom(before)
+                        Dim newCell As CellData = If(byRows, EnsureCell(p, q), EnsureCell(q, p))
+                        newCell.CopyFormatFrom(before)
                     Next
                 Next
             End If
@@ -308,7 +308,7 @@ Namespace Microsoft.Office.Interop.Excel
             Dim bang As Integer = s.LastIndexOf("!"c)
             If bang > 0 Then
                 Dim sheetName As String = s.Substring(0, bang).Trim("'"c)
-                Return DirectCast(Book.Worksheets(sheetName), Worksheet).Range(s.Substring(bang + 1))
+                Return Book.Worksheets(sheetName).Range(s.Substring(bang + 1))
             End If
             Dim areas As List(Of XlRect) = ParseAddress(s)
             If areas IsNot Nothing Then Return New Range(Me, areas)
@@ -320,8 +320,7 @@ Namespace Microsoft.Office.Interop.Excel
 
         Public ReadOnly Property UsedRange As Range
             Get
-                Dim ext As XlRect = ValueExtent()
-                Return New Range(Me, If(ext, New XlRect(1, 1, 1, 1)))
+                Return New Range(Me, If(ValueExtent(), New XlRect(1, 1, 1, 1)))
             End Get
         End Property
 
