@@ -165,6 +165,7 @@ namespace evnobex {
 
             evnobexReturns retObj = new evnobexReturns();
             string sXPath_Child = "";
+            string sXPath_Steps;
             if (sXPath.Length < 2) {
                 retObj.Code = -1;
                 retObj.AddErrorMessage("文法エラー。");
@@ -229,6 +230,7 @@ namespace evnobex {
                     }
                     retObj.AddValue(sInterpretationXPath);
                     retObj.AddValue(sXPath_Child);
+                    sXPath_Steps = sXPath_Child;
 
                 } else {
 
@@ -239,15 +241,8 @@ namespace evnobex {
                         sXPath_Child = sXPath.Substring(nInd + 1);
                     }
                     retObj.AddValue(sXPath_Child);
-
-                    string sRootElm = (nInd > -1) ? sXPath.Substring(1, nInd - 1) : sXPath.Substring(1);
-                    if (!Regex.IsMatch(sRootElm, ".+\\[\\d+\\]$")) {
-                        if ((sRootElm.IndexOf("[") > -1) || (sRootElm.IndexOf("]") > -1)) {
-                            retObj.Code = -1;
-                            retObj.AddErrorMessage("文法エラー。中間要素はタグ名[数字]あるいはタグ名のみである必要があります。");
-                            return retObj;
-                        }
-                    }
+                    // The root step is checked below with the steps after it.
+                    sXPath_Steps = sXPath.Substring(1);
 
                 }
 
@@ -261,9 +256,9 @@ namespace evnobex {
             //------------------------------
 
 
-            string[] Xpath_Elements = sXPath_Child.Split('/');
-            // Every later step must be either a bare tag or a tag ending in [digits], such as "tr"
-            // or "tr[2]". Brackets anywhere else are a syntax error.
+            string[] Xpath_Elements = sXPath_Steps.Split('/');
+            // Every step checked here must be either a bare tag or a tag ending in [digits], such
+            // as "tr" or "tr[2]". Brackets anywhere else are a syntax error.
             foreach (string sXpath_Elm in Xpath_Elements) {
 
 
