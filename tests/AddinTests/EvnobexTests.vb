@@ -60,6 +60,8 @@ Public Class EvnobexTests
         Dim bex As New zalmeBex(Nothing)
         Assert.Equal(-1, bex.htmlXPathSelect("body/div").Code)
         Assert.Equal(-1, bex.htmlXPathSelect("/body[x]/div").Code)
+        Assert.Equal(-1, bex.htmlXPathSelect("/tr[x][2]").Code)
+        Assert.Equal(-1, bex.htmlXPathSelect("//div/p[@class='a'][1]").Code)
     End Sub
 
     <Fact>
