@@ -270,7 +270,7 @@ Partial Public Class RibbonWe
             For nColumn As Integer = 1 To DirectCast(Globals.ThisAddIn.Application.ActiveSheet(), Microsoft.Office.Interop.Excel.Worksheet).UsedRange.Columns.Count
                 objOneCell = objBaseCell.Offset(0, nColumn)
 
-                If Not objOneCell.Value2 Is Nothing AndAlso objOneCell.Value2 = objBaseCell.Value2 Then
+                If Not objOneCell.Value2 Is Nothing AndAlso objOneCell.Value2.Equals(objBaseCell.Value2) Then
                     objReturnRange = Globals.ThisAddIn.Application.Union(objReturnRange, objOneCell)
                 End If
             Next
@@ -291,7 +291,7 @@ Partial Public Class RibbonWe
             For nRow As Integer = 1 To DirectCast(Globals.ThisAddIn.Application.ActiveSheet(), Microsoft.Office.Interop.Excel.Worksheet).UsedRange.Rows.Count
                 objOneCell = objBaseCell.Offset(nRow, 0)
 
-                If Not objOneCell.Value2 Is Nothing AndAlso objOneCell.Value2 = objBaseCell.Value2 Then
+                If Not objOneCell.Value2 Is Nothing AndAlso objOneCell.Value2.Equals(objBaseCell.Value2) Then
                     objReturnRange = Globals.ThisAddIn.Application.Union(objReturnRange, objOneCell)
                 End If
             Next

@@ -50,6 +50,9 @@ Public Class RibbonCellJobTests
         Next
         ws.Range("C2").Value2 = "y"
         ws.Range("B5").Value2 = "y"
+        ' A number beside the text is not the same value.
+        ws.Range("E2").Value2 = 5
+        ws.Range("B3").Value2 = 5
         ClickOn(ws, "B2:C3", rb.btnCellSelectSameValueRow)
         Assert.Equal("B2,D2,F2", Selected())
         ClickOn(ws, "B2:C3", rb.btnCellSelectSameValueColumn)
