@@ -188,7 +188,7 @@ Public Class dlgCellTextEdit
         Dim cellView As Excel.Range = m_ExcelApp.Selection(1, 1)
         Dim intRow As Integer = cellView.Row
 
-        If m_ExcelApp.Rows.Count > intRow + 1 Then
+        If m_ExcelApp.Rows.Count > intRow Then
             Dim viewCell As Excel.Range = cellView.Offset(1, 0)
             SetViewText(viewCell)
         End If
@@ -208,7 +208,7 @@ Public Class dlgCellTextEdit
         Dim cellView As Excel.Range = m_ExcelApp.Selection(1, 1)
         Dim intColumn As Integer = cellView.Column
 
-        If m_ExcelApp.Columns.Count > intColumn + 1 Then
+        If m_ExcelApp.Columns.Count > intColumn Then
             Dim viewCell As Excel.Range = cellView.Offset(0, 1)
             SetViewText(viewCell)
         End If

@@ -350,6 +350,8 @@ Public Class ToolWindowTests
         Dim ws = AddinHost.NewSheet()
         ws.Range("A1").Value2 = "一行目" & vbLf & "二行目"
         ws.Range("A2").Value2 = "下のセル"
+        ws.Range("A1048576").Value2 = "最終行"
+        ws.Range("XFD1").Value2 = "最終列"
         Dim lstShown As New List(Of String)
         AddinHost.Answering(Sub() AddinHost.Click(AddinHost.Ribbon.btnAreaTextBox),
                             Function(frm)
@@ -359,10 +361,17 @@ Public Class ToolWindowTests
                                 lstShown.Add(dlg.txbCellText.Text)
                                 dlg.txbCellText.Text = "書き換え" & vbCrLf & "二行"
                                 ClickOn(dlg.pbxUpdateText)
+                                ' Alt+arrow reaches the sheet's last row and last column.
+                                ws.Range("A1048575").Select()
+                                Raise(dlg, "OnKeyDown", New KeyEventArgs(Keys.Alt Or Keys.Down))
+                                lstShown.Add(dlg.txbCellText.Text)
+                                ws.Range("XFC1").Select()
+                                Raise(dlg, "OnKeyDown", New KeyEventArgs(Keys.Alt Or Keys.Right))
+                                lstShown.Add(dlg.txbCellText.Text)
                                 Return DialogResult.Cancel
                             End Function)
-        Assert.Equal({"一行目" & vbCrLf & "二行目", "下のセル"}, lstShown.ToArray())
-        Assert.Equal("A2", Addr(AddinHost.App.Selection))
+        Assert.Equal({"一行目" & vbCrLf & "二行目", "下のセル", "最終行", "最終列"}, lstShown.ToArray())
+        Assert.Equal("XFD1", Addr(AddinHost.App.Selection))
         Assert.Equal("書き換え" & vbLf & "二行", ws.Range("A2").Value2)
     End Sub
 
