@@ -444,7 +444,7 @@ Public Class frmColorSelecter
 
             Case "Border"
                 ' Only the top edge border is read to get the border colour.
-                If rng.Borders(Excel.XlBordersIndex.xlEdgeTop).Color = Excel.XlColorIndex.xlColorIndexNone Then
+                If rng.Borders(Excel.XlBordersIndex.xlEdgeTop).LineStyle = Excel.XlLineStyle.xlLineStyleNone Then
                     res.Code = 100
                     Return res
                 End If

@@ -107,6 +107,16 @@ Public Class ToolWindowRuleTests
         Finally
             ClickOn(frm.pbxClose)
         End Try
+
+        ' 罫線 mode takes the top edges' colours: a cell without a top edge gives none.
+        ws.Range("C4").Borders(Excel.XlBordersIndex.xlEdgeTop).Color = red
+        ws.Range("C3:E5").Select()
+        AddinHost.Click(AddinHost.Ribbon.btnColorToolBorder)
+        frm = OpenWindow(Of frmColorSelecterControl)()
+        pal = OpenWindow(Of frmColorSelecter)()
+        ClickOn(pal.pbxEjectorColor)
+        Assert.Equal({red.ToArgb()}, pal.tpExtent.Controls.OfType(Of PictureBox).Where(Function(p) TypeOf p.Tag Is cBackColorLink AndAlso Not CType(p.Tag, cBackColorLink).bNothing).Select(Function(p) p.BackColor.ToArgb()))
+        ClickOn(frm.pbxClose)
     End Sub
 
     <Fact>
