@@ -1725,6 +1725,7 @@ lblEnd:
         tvFolder.Nodes(1).Remove()
         AddNode(tvFolder.Nodes, m_sRootFolder)
         tvFolder.Nodes(1).Expand()
+        SetMyFolderFromSettings()
     End Sub
 
 

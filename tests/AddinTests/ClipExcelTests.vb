@@ -329,6 +329,9 @@ Public Class ClipExcelTests
             frm.tvFolder.SelectedNode = frm.tvFolder.Nodes(0)
             frm.tsbtnMyFolder.PerformClick()
             Assert.Equal(sRenamed, CStr(frm.tvFolder.SelectedNode.Tag))
+            frm.tsbtnRenewFolder.PerformClick()
+            frm.tsbtnMyFolder.PerformClick()
+            Assert.Same(Node(frm, sRenamed), frm.tvFolder.SelectedNode)
 
             Dim sOutside = Directory.CreateDirectory(Path.Combine(sParent, "外部")).FullName
             WaitFor(Function() Node(frm, sOutside) IsNot Nothing)
