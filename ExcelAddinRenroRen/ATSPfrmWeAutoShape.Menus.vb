@@ -884,7 +884,7 @@ Partial Public Class ATSPfrmWeAutoShape
 
     Private Sub FileSystemWatcher1_Renamed(ByVal sender As Object, ByVal e As System.IO.RenamedEventArgs) Handles FileSystemWatcher1.Renamed
         '自分の管理しているフォルダ内ではない場合は何もしない
-        If IsMyFolderElement(e.FullPath) = False Then
+        If IsMyFolderElement(e.OldFullPath) = False Then
             Exit Sub
         End If
         'マイフォルダのルートが変更されたときにはセッティングを変更する

@@ -401,6 +401,15 @@ Public Class AutoShapeTests
         Assert.Equal(sOther, Setting("DataFolder"))
         Assert.Equal(sOther, frm.tvFolder.Nodes(1).Tag)
         Assert.NotNull(FindNode(frm.tvFolder.Nodes(1), Path.Combine(sOther, "X")))
+
+        ' The data folder renamed outside: the setting, the root node and its parts list follow.
+        WriteOasx(Path.Combine(sOther, "d.oasx"), MsoAutoShapeType.msoShapeOval, "丸")
+        frm.tsbtnShowWhiteBoard.PerformClick()
+        Directory.Move(sOther, sOther & "2")
+        Assert.True(WaitFor(Function() Setting("DataFolder") = sOther & "2"))
+        Assert.Equal("Other2", frm.tvFolder.Nodes(1).Text)
+        ShowFolder(frm, sOther & "2")
+        Assert.Equal("1個の図形があります。", frm.tsslMessage.Text)
     End Sub
 
     ''' <summary>
