@@ -264,7 +264,7 @@ namespace evnobex {
 
                 //---xpath要素が以下のような形式であることをチェック
                 //タグ[^カウント^]
-                if (!Regex.IsMatch(sXpath_Elm, "[^\\[\\]]+\\[\\d+\\]$")) {
+                if (!Regex.IsMatch(sXpath_Elm, "^[^\\[\\]]+\\[\\d+\\]$")) {
                     if ((sXpath_Elm.IndexOf("[") > -1) || (sXpath_Elm.IndexOf("]") > -1)) {
                         //[]が途中に埋まっている時、想定外
                         retObj.Code = -1;

@@ -62,6 +62,7 @@ Public Class EvnobexTests
         Assert.Equal(-1, bex.htmlXPathSelect("/body[x]/div").Code)
         Assert.Equal(-1, bex.htmlXPathSelect("/tr[x][2]").Code)
         Assert.Equal(-1, bex.htmlXPathSelect("//div/p[@class='a'][1]").Code)
+        Assert.Equal(-1, bex.htmlXPathSelect("/tr]x[2]").Code)
     End Sub
 
     <Fact>
