@@ -20,6 +20,11 @@ Public Class ToolWindowRuleTests
         Return page.Controls.OfType(Of PictureBox).First(Function(p) TypeOf p.Tag Is cBackColorLink AndAlso p.BackColor.ToArgb() = cl.ToArgb())
     End Function
 
+    ''' <summary>The colours (ARGB) that 抽出 put on the palette's extracted tab, in its order.</summary>
+    Private Shared Function Extracted(ByVal pal As frmColorSelecter) As IEnumerable(Of Integer)
+        Return pal.tpExtent.Controls.OfType(Of PictureBox).Where(Function(p) TypeOf p.Tag Is cBackColorLink AndAlso Not CType(p.Tag, cBackColorLink).bNothing).Select(Function(p) p.BackColor.ToArgb())
+    End Function
+
     <Fact>
     Public Sub ColorTool_BorderModeDrawsTheChosenLineStyleAndOpensOneWindowAtATime()
         Dim ws = AddinHost.NewSheet()
@@ -97,8 +102,7 @@ Public Class ToolWindowRuleTests
         Dim pal = OpenWindow(Of frmColorSelecter)()
         Try
             ClickOn(pal.pbxEjectorColor)
-            Dim extracted = pal.tpExtent.Controls.OfType(Of PictureBox).Where(Function(p) TypeOf p.Tag Is cBackColorLink AndAlso Not CType(p.Tag, cBackColorLink).bNothing)
-            Assert.Equal({red.ToArgb(), lime.ToArgb()}.OrderBy(Function(n) n), extracted.Select(Function(p) p.BackColor.ToArgb()).OrderBy(Function(n) n))
+            Assert.Equal({red.ToArgb(), lime.ToArgb()}.OrderBy(Function(n) n), Extracted(pal).OrderBy(Function(n) n))
             Assert.Equal(2, pal.TabControl1.SelectedIndex)
             ClickOn(Swatch(pal.tpExtent, lime))
             ws.Range("G5").Select()
@@ -115,7 +119,7 @@ Public Class ToolWindowRuleTests
         frm = OpenWindow(Of frmColorSelecterControl)()
         pal = OpenWindow(Of frmColorSelecter)()
         ClickOn(pal.pbxEjectorColor)
-        Assert.Equal({red.ToArgb()}, pal.tpExtent.Controls.OfType(Of PictureBox).Where(Function(p) TypeOf p.Tag Is cBackColorLink AndAlso Not CType(p.Tag, cBackColorLink).bNothing).Select(Function(p) p.BackColor.ToArgb()))
+        Assert.Equal({red.ToArgb()}, Extracted(pal))
         ClickOn(frm.pbxClose)
     End Sub
 
