@@ -779,7 +779,7 @@ Partial Public Class ATSPfrmWeAutoShape
         '親フォルダが選択されている場合は、自分の下に作成されたフォルダを表示する
         '作成したフォルダをレポートする
         Dim CurrentFolder As String = ""
-        If tvFolder.SelectedNode IsNot tvFolder.Nodes(0) Then
+        If tvFolder.SelectedNode IsNot Nothing AndAlso tvFolder.SelectedNode IsNot tvFolder.Nodes(0) Then
             CurrentFolder = CType(tvFolder.SelectedNode.Tag, String)
         End If
 
@@ -897,7 +897,7 @@ Partial Public Class ATSPfrmWeAutoShape
 
         '現在のフォルダは消えるかもしれない
         Dim CurrentFolder As String = ""
-        If tvFolder.SelectedNode IsNot tvFolder.Nodes(0) Then
+        If tvFolder.SelectedNode IsNot Nothing AndAlso tvFolder.SelectedNode IsNot tvFolder.Nodes(0) Then
             CurrentFolder = CType(tvFolder.SelectedNode.Tag, String)
         End If
 
@@ -949,7 +949,7 @@ Partial Public Class ATSPfrmWeAutoShape
         End If
 
         Dim CurrentFolder As String = ""
-        If tvFolder.SelectedNode IsNot tvFolder.Nodes(0) Then
+        If tvFolder.SelectedNode IsNot Nothing AndAlso tvFolder.SelectedNode IsNot tvFolder.Nodes(0) Then
             CurrentFolder = CType(tvFolder.SelectedNode.Tag, String)
         End If
 

@@ -1389,7 +1389,7 @@ lblEnd:
         End If
 
         Dim sTarget As String = ""
-        If Not tvFolder.SelectedNode Is tvFolder.Nodes(0) Then
+        If tvFolder.SelectedNode IsNot Nothing AndAlso Not tvFolder.SelectedNode Is tvFolder.Nodes(0) Then
             sTarget = tvFolder.SelectedNode.Tag
         End If
 
@@ -1500,7 +1500,7 @@ lblEnd:
         End If
 
         Dim sTarget As String = ""
-        If Not tvFolder.SelectedNode Is tvFolder.Nodes(0) Then
+        If tvFolder.SelectedNode IsNot Nothing AndAlso Not tvFolder.SelectedNode Is tvFolder.Nodes(0) Then
             sTarget = tvFolder.SelectedNode.Tag
         End If
         RebuildFolderTree()
@@ -1543,7 +1543,7 @@ lblEnd:
             End If
         Else
             Dim sTarget As String = ""
-            If Not tvFolder.SelectedNode Is tvFolder.Nodes(0) Then
+            If tvFolder.SelectedNode IsNot Nothing AndAlso Not tvFolder.SelectedNode Is tvFolder.Nodes(0) Then
                 sTarget = tvFolder.SelectedNode.Tag
             End If
             RebuildFolderTree()

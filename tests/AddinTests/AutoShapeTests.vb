@@ -1,4 +1,4 @@
-Imports System.Xml
+﻿Imports System.Xml
 Imports System.Drawing
 Imports Microsoft.Office.Core
 
@@ -360,6 +360,14 @@ Public Class AutoShapeTests
             WriteOasx(Path.Combine(m_sRoot, sName & ".oasx"), MsoAutoShapeType.msoShapeOval, "丸")
         Next
         Dim frm = Palette()
+        ' With no node selected, folders made, renamed and deleted on disk show in the tree.
+        Dim sMade = Path.Combine(m_sRoot, "新規")
+        Directory.CreateDirectory(sMade)
+        Assert.True(WaitFor(Function() FindNode(frm.tvFolder.Nodes(1), sMade) IsNot Nothing))
+        Directory.Move(sMade, sMade & "2")
+        Assert.True(WaitFor(Function() FindNode(frm.tvFolder.Nodes(1), sMade & "2") IsNot Nothing))
+        Directory.Delete(sMade & "2")
+        Assert.True(WaitFor(Function() FindNode(frm.tvFolder.Nodes(1), sMade & "2") Is Nothing))
         ShowFolder(frm, m_sRoot)
         Assert.Equal("3個の図形があります。", frm.tsslMessage.Text)
         frm.tsbtnRenewFolder.PerformClick()
@@ -404,7 +412,6 @@ Public Class AutoShapeTests
 
         ' The data folder renamed outside: the setting, the root node and its parts list follow.
         WriteOasx(Path.Combine(sOther, "d.oasx"), MsoAutoShapeType.msoShapeOval, "丸")
-        frm.tsbtnShowWhiteBoard.PerformClick()
         Directory.Move(sOther, sOther & "2")
         Assert.True(WaitFor(Function() Setting("DataFolder") = sOther & "2"))
         Assert.Equal("Other2", frm.tvFolder.Nodes(1).Text)
