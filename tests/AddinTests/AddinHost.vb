@@ -46,6 +46,20 @@ Public Module AddinHost
         Return cond()
     End Function
 
+    ''' <summary>
+    ''' Makes a folder under sParent on disk, renames it and deletes it; after each step the window's
+    ''' tree follows (shown tells whether a folder has a node).
+    ''' </summary>
+    Public Sub FolderMadeRenamedDeleted(ByVal sParent As String, ByVal shown As Func(Of String, Boolean))
+        Dim sMade = Path.Combine(sParent, "新規")
+        Directory.CreateDirectory(sMade)
+        Assert.True(WaitFor(Function() shown(sMade)))
+        Directory.Move(sMade, sMade & "2")
+        Assert.True(WaitFor(Function() shown(sMade & "2")))
+        Directory.Delete(sMade & "2")
+        Assert.True(WaitFor(Function() Not shown(sMade & "2")))
+    End Sub
+
     ''' <summary>Raises a ribbon button's Click, as Excel does.</summary>
     Public Sub Click(ByVal button As RibbonButton)
         button.PerformClick()

@@ -361,13 +361,7 @@ Public Class AutoShapeTests
         Next
         Dim frm = Palette()
         ' With no node selected, folders made, renamed and deleted on disk show in the tree.
-        Dim sMade = Path.Combine(m_sRoot, "新規")
-        Directory.CreateDirectory(sMade)
-        Assert.True(WaitFor(Function() FindNode(frm.tvFolder.Nodes(1), sMade) IsNot Nothing))
-        Directory.Move(sMade, sMade & "2")
-        Assert.True(WaitFor(Function() FindNode(frm.tvFolder.Nodes(1), sMade & "2") IsNot Nothing))
-        Directory.Delete(sMade & "2")
-        Assert.True(WaitFor(Function() FindNode(frm.tvFolder.Nodes(1), sMade & "2") Is Nothing))
+        FolderMadeRenamedDeleted(m_sRoot, Function(s) FindNode(frm.tvFolder.Nodes(1), s) IsNot Nothing)
         ShowFolder(frm, m_sRoot)
         Assert.Equal("3個の図形があります。", frm.tsslMessage.Text)
         frm.tsbtnRenewFolder.PerformClick()

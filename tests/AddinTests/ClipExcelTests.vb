@@ -306,16 +306,7 @@ Public Class ClipExcelTests
         Dim sRoot = CStr(frm.tvFolder.Nodes(1).Tag)
         Try
             ' With no node selected, folders made, renamed and deleted on disk show in the tree.
-            Dim sMade = Path.Combine(sParent, "新規")
-            Directory.CreateDirectory(sMade)
-            WaitFor(Function() Node(frm, sMade) IsNot Nothing)
-            Assert.NotNull(Node(frm, sMade))
-            Directory.Move(sMade, sMade & "2")
-            WaitFor(Function() Node(frm, sMade & "2") IsNot Nothing)
-            Assert.NotNull(Node(frm, sMade & "2"))
-            Directory.Delete(sMade & "2")
-            WaitFor(Function() Node(frm, sMade & "2") Is Nothing)
-            Assert.Null(Node(frm, sMade & "2"))
+            FolderMadeRenamedDeleted(sParent, Function(s) Node(frm, s) IsNot Nothing)
 
             frm.tsbtnRenewFolder.PerformClick()
             frm.tvFolder.SelectedNode = Node(frm, sParent)
