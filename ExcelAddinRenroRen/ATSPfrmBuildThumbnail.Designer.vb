@@ -118,7 +118,8 @@ Partial Class ATSPfrmBuildThumbnail
         '
         'frmBuildThumbnail
         '
-        Me.AcceptButton = Me.btnCancel
+        Me.AcceptButton = Me.btnOK
+        Me.CancelButton = Me.btnCancel
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 12.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(284, 222)
