@@ -81,7 +81,8 @@ Public Class ATSPfrmPicker
             ' form can be resized from a 5-pixel band inside the client area.
             Case WM_NCHITTEST
                 'フォームの表示エリア内でのマウス位置を取得
-                Dim ptMousePoint As Point = PointToClient(New Point(m.LParam.ToInt32() Mod 65536, m.LParam.ToInt32() \ 65536))
+                Dim lParamBytes As Byte() = BitConverter.GetBytes(m.LParam.ToInt64())
+                Dim ptMousePoint As Point = PointToClient(New Point(BitConverter.ToInt16(lParamBytes, 0), BitConverter.ToInt16(lParamBytes, 2)))
                 'フォームの表示されているエリア内なら検査
                 If ptMousePoint.X > ClientRectangle.Right Then Exit Select
                 If ptMousePoint.X < ClientRectangle.Left Then Exit Select
@@ -265,7 +266,7 @@ Public Class ATSPfrmPicker
 
         'セルサイズに合わせた大きさに再度描画
         Dim imgBtn As Bitmap = DirectCast(CType(Me.Owner, ATSPfrmWeAutoShape).ImageToCellImage(imgBase, _
-                                                          dgvImage.Columns(dgvImage.CurrentCell.ColumnIndex).Width, _
+                                                          dgvImage.Columns(nCell).Width, _
                                                           dgvImage.Rows(nRow).Height).Value, Bitmap)
         ' The scaled copy is what the cell keeps, so the decoded source image can be released
         ' here.
