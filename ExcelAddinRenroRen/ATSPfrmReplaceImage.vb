@@ -69,6 +69,7 @@ Public Class ATSPfrmReplaceImage
                 Me.pbxOasxImageNew.Load(sImageFile)
             End If
         End With
+        myOpenFileDialog.Dispose()
 
     End Sub
 
