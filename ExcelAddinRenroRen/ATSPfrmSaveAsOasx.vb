@@ -157,8 +157,8 @@ Public Class ATSPfrmSaveAsOasx
 
         ' 以前のtag要素は全て削除
         Dim xmlNodetagAll As XmlNodeList = xmlElemeAutoShape.SelectNodes("Tag")
-        For Each xmlElementTag As XmlElement In xmlNodetagAll
-            xmlElemeAutoShape.RemoveChild(xmlElementTag)
+        For iOld As Integer = xmlNodetagAll.Count - 1 To 0 Step -1
+            xmlElemeAutoShape.RemoveChild(xmlNodetagAll(iOld))
         Next
         Dim iTag As Integer = 0
         For Each dgvrTag As DataGridViewRow In dgvTag.Rows
@@ -230,14 +230,21 @@ Public Class ATSPfrmSaveAsOasx
             'fileが存在する場合
             If File.Exists(ofLoad.FileName) Then
 
-                ckbxUseOldImage.Enabled = True
+                ckbxUseOldImage.Checked = False
+                ckbxUseOldImage.Enabled = False
+
+                Dim xmlDoc As New XmlDocument
+                ' 選択したXMLファイルを開く
+                Try
+                    xmlDoc.Load(txbFileName.Text)
+                Catch ex As XmlException
+                    MsgBox(ex.Message, MsgBoxStyle.Critical, "図形ファイル保存")
+                    Exit Sub
+                End Try
 
                 '既にあるタグはdatagridviewを一度クリア後設定
                 dgvTag.Rows.Clear()
                 ' Tags already in the grid are replaced by the chosen file's tags.
-                Dim xmlDoc As New XmlDocument
-                ' 選択したXMLファイルを開く
-                xmlDoc.Load(txbFileName.Text)
 
                 Dim xmlNodetag As XmlNodeList = xmlDoc.DocumentElement.SelectNodes("AutoShape[1]/Tag")
                 For Each xmlNodeCurrent As XmlElement In xmlNodetag
@@ -266,6 +273,7 @@ Public Class ATSPfrmSaveAsOasx
                 Dim xmlElementAutoShape As XmlElement = CType(xmlDoc.DocumentElement.SelectSingleNode("AutoShape[1]"), XmlElement)
                 ' Becomes an empty string if the file's AutoShape has no image attribute.
                 m_sOldImageString = xmlElementAutoShape.GetAttribute("image")
+                ckbxUseOldImage.Enabled = True
             Else
                 ' Unchecking stops an image taken from an earlier browsed file from being written
                 ' into a new file.
