@@ -99,11 +99,17 @@ Public Class ATSPfrmSearchOasX
     Private Function Search(ByVal sParentFolder As String, ByVal sKeyword As String) As evnobex.evnobexReturns
         Dim oResults As New evnobex.evnobexReturns()
         Dim asFiles As IEnumerable(Of String)
-        If Me.ckbxDeepSearch.Checked = True Then
-            asFiles = System.IO.Directory.EnumerateFiles(sParentFolder, "*.oasx", SearchOption.AllDirectories)
-        Else
-            asFiles = System.IO.Directory.EnumerateFiles(sParentFolder, "*.oasx", SearchOption.TopDirectoryOnly)
-        End If
+        Try
+            If Me.ckbxDeepSearch.Checked = True Then
+                asFiles = System.IO.Directory.EnumerateFiles(sParentFolder, "*.oasx", SearchOption.AllDirectories)
+            Else
+                asFiles = System.IO.Directory.EnumerateFiles(sParentFolder, "*.oasx", SearchOption.TopDirectoryOnly)
+            End If
+        Catch ex As Exception
+            oResults.Code = evnobex.evnobexReturns.evnobexResults.GeneralFailure
+            oResults.AddErrorMessage(ex.Message)
+            Return oResults
+        End Try
         Me.tsslMessage.Text = "検索中..."
         ' Lets the status label repaint before the loop below blocks the UI thread.
         Application.DoEvents()
@@ -144,7 +150,9 @@ Public Class ATSPfrmSearchOasX
                             Try
                                 Dim aImage() As Byte = System.Convert.FromBase64String(oAutoShape.GetAttribute("image"))
                                 Dim oMem As New IO.MemoryStream(aImage)
-                                oImage = Image.FromStream(oMem, True)
+                                Dim oSrcImage As Image = Image.FromStream(oMem, True)
+                                oImage = New Bitmap(oSrcImage)
+                                oSrcImage.Dispose()
                                 oMem.Dispose()
                             Catch ex As Exception
                                 ' This leaves only the tag loop, so an AutoShape whose image
@@ -164,6 +172,7 @@ Public Class ATSPfrmSearchOasX
                             End If
 
                             row.Cells(1).Value = oImage2
+                            row.Cells(1).Tag = oAutoShape
                             row.Cells(2).Value = CStr(sFile)
                             row.Cells(2).Style.WrapMode = DataGridViewTriState.True
                             ' PasteToSheet and btnAdd_Click cast this back to XmlDocument, so it
@@ -283,7 +292,7 @@ Public Class ATSPfrmSearchOasX
         Dim oForm As ATSPfrmWeAutoShape = DirectCast(Me.Owner, ATSPfrmWeAutoShape)
         Dim oXmlDoc As System.Xml.XmlDocument = Me.dgvSearchResult.CurrentRow.Tag
 
-        Dim oAutoShape As System.Xml.XmlElement = DirectCast(oXmlDoc.DocumentElement.ChildNodes(0), System.Xml.XmlElement)
+        Dim oAutoShape As System.Xml.XmlElement = DirectCast(Me.dgvSearchResult.CurrentRow.Cells(1).Tag, System.Xml.XmlElement)
 
         Dim oResultsA As evnobex.evnobexReturns = oForm.SetClipboard(oAutoShape) 'oAutoShapeをクリップボードにコピー
         If oResultsA.Code <> evnobex.evnobexReturns.evnobexResults.Success Then
