@@ -67,7 +67,7 @@ Public Class ATSPfrmTagEditFolder
 
         ' The box is checked by default, so subfolders are included unless the user clears it.
         If ckbxDeepSearch.Checked = True Then
-            objEnumerator = Directory.EnumerateFiles(sParentFolder, "*.oasx", SearchOption.AllDirectories)
+            objEnumerator = EnumerateOasxFiles(sParentFolder)
         Else
             objEnumerator = Directory.EnumerateFiles(sParentFolder, "*.oasx", SearchOption.TopDirectoryOnly)
         End If
@@ -160,7 +160,7 @@ Public Class ATSPfrmTagEditFolder
         Dim objEnumerator As IEnumerable(Of String)
 
         If ckbxDeepSearch.Checked = True Then
-            objEnumerator = Directory.EnumerateFiles(sParentFolder, "*.oasx", SearchOption.AllDirectories)
+            objEnumerator = EnumerateOasxFiles(sParentFolder)
         Else
             objEnumerator = Directory.EnumerateFiles(sParentFolder, "*.oasx", SearchOption.TopDirectoryOnly)
         End If
@@ -272,7 +272,7 @@ Public Class ATSPfrmTagEditFolder
         Dim objEnumerator As IEnumerable(Of String)
 
         If ckbxDeepSearch.Checked = True Then
-            objEnumerator = Directory.EnumerateFiles(sParentFolder, "*.oasx", SearchOption.AllDirectories)
+            objEnumerator = EnumerateOasxFiles(sParentFolder)
         Else
             objEnumerator = Directory.EnumerateFiles(sParentFolder, "*.oasx", SearchOption.TopDirectoryOnly)
         End If
@@ -327,6 +327,12 @@ Public Class ATSPfrmTagEditFolder
                     ' is saved again for every later shape in it.
                     If objListTags.Count > 0 Then
                         objFendaNix.Save(sFullPathFileName)
+
+                        If objFendaNix.Result.Code <> 0 Then
+                            rbt.CopyFrom(objFendaNix.Result)
+
+                            Return rbt
+                        End If
                     End If
                 Next
             End If
@@ -361,6 +367,19 @@ Public Class ATSPfrmTagEditFolder
             xmlElmAutoShape.AppendChild(xmlElmAttribute)
         End If
     End Sub
+
+    Private Function EnumerateOasxFiles(sFolder As String) As List(Of String)
+        Dim objList As New List(Of String)(Directory.GetFiles(sFolder, "*.oasx"))
+
+        For Each sSubFolder As String In Directory.GetDirectories(sFolder)
+            Try
+                objList.AddRange(EnumerateOasxFiles(sSubFolder))
+            Catch ex As UnauthorizedAccessException
+            End Try
+        Next
+
+        Return objList
+    End Function
 
     Private Sub btnClose_Click(sender As Object, e As EventArgs) Handles btnClose.Click
         ' btnClose is also the AcceptButton, so pressing Enter closes the dialog with OK.
