@@ -113,9 +113,10 @@ Partial Public Class ATSPfrmWeAutoShape
             Try
                 ' Append is False, so the file is overwritten. Write errors are ignored so that
                 ' closing still goes on.
-                Dim sw As New StreamWriter(m_sWhiteboardFile, False, System.Text.Encoding.GetEncoding("shift_jis"))
-                sw.Write(cryptor3DES.EncryptedSourceBase64)
-                sw.Close()
+                Using sw As New StreamWriter(m_sWhiteboardFile, False, System.Text.Encoding.GetEncoding("shift_jis"))
+                    sw.Write(cryptor3DES.EncryptedSourceBase64)
+                    sw.Close()
+                End Using
             Catch ex As Exception
                 ' - pass -
             End Try
