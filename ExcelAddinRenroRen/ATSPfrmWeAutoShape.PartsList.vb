@@ -924,7 +924,8 @@ Partial Public Class ATSPfrmWeAutoShape
 
         ' イメージを再表示する
         tsbtnFilePaste.Enabled = False
-        BuildCellsFromFile()
+        tsslMessage.Text = BuildCellsFromFile() & "個の図形があります。"
+        InitToolButtons()
 
     End Sub
 
@@ -1039,6 +1040,9 @@ Partial Public Class ATSPfrmWeAutoShape
         ' The grid cell is updated only after the save succeeds, and it uses the same sizing as
         ' BuildCellsFromFile: first column width by row height.
         Dim img As Image = ImageToCellImage(CurrentAutoshapeInfo.img, dgvImage.Columns(0).Width, dgvImage.CurrentRow.Height).Value
+        If CType(xmlDocSrc.DocumentElement.SelectSingleNode(REGISTRY_ACTIVATE_VALUE), XmlElement).HasAttribute("SlidesPackage") Then
+            SetSlideIcon(img)
+        End If
 
         ' データグリッドに反映
         dgvImage.CurrentCell.Value = img
