@@ -109,6 +109,7 @@ Partial Public Class ATSPfrmWeAutoShape
             Dim imgBase As Image = ret.Value
             ret = ImageToCellImage(imgBase, THUMBNAIL_WIDTH, THUMBNAIL_WIDTH)
             Dim imgDisp As Bitmap = ret.Value
+            If imgDisp IsNot Nothing Then imgDisp.Dispose()
             ' Position comes from nCount, which only advances for drawn files, so skipped files
             ' leave no gap. For example, the eighth drawn image (nCount = 7) lands in row 1,
             ' column 2, at x = 4 + 2 * 68 = 140 and y = 4 + 68 = 72.
@@ -148,9 +149,11 @@ Partial Public Class ATSPfrmWeAutoShape
                 ThumbnailImg.Save(sFileName, Imaging.ImageFormat.Png)
             Catch ex As Exception
                 MsgBox(ex.Message, vbOKOnly Or vbCritical, "サムネイルファイル保存エラー")
+                ThumbnailImg.Dispose()
                 Return
             End Try
         End If
+        ThumbnailImg.Dispose()
         tsslMessage.Text = "サムネイルを作成しました。"
     End Sub
     Private Sub tsbtnFolderTagEdit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbtnFolderTagEdit.Click
@@ -259,9 +262,13 @@ Partial Public Class ATSPfrmWeAutoShape
         ' the file name typed in the dialog.
         If AutoShapefrm.ShowDialog(Me) = Windows.Forms.DialogResult.Cancel Then
             retData.Code = -1
+            AutoShapefrm.Dispose()
+            imgBase.Dispose()
             Return retData
         End If
         retData.Value = AutoShapefrm.txbFileName.Text
+        AutoShapefrm.Dispose()
+        imgBase.Dispose()
         ' Saving from the scratch board moves the shape: its cell is cleared after the file is
         ' written.
         If Me.tvFolder.SelectedNode Is Me.tvFolder.Nodes.Item(0) Then
@@ -288,7 +295,8 @@ Partial Public Class ATSPfrmWeAutoShape
         ' The saved picture is the stored PNG preview, re-encoded to the chosen format. It is not
         ' re-rendered from the shape data.
         Dim img As Byte() = Convert.FromBase64String(CType(ainf.xmlDocAutoShape.DocumentElement.ChildNodes.Item(0), Xml.XmlElement).GetAttribute("image"))
-        Dim imgSave As Image = Image.FromStream(New IO.MemoryStream(img), True)
+        Dim msSave As New IO.MemoryStream(img)
+        Dim imgSave As Image = Image.FromStream(msSave, True)
         Try
             Select Case Path.GetExtension(sfd.FileName).ToLower
                 Case ".png"
@@ -304,6 +312,9 @@ Partial Public Class ATSPfrmWeAutoShape
         Catch ex As Exception
             MsgBox(ex.Message, vbOKOnly Or vbCritical, "イメージ保存")
             Return
+        Finally
+            imgSave.Dispose()
+            msSave.Dispose()
         End Try
         tsslMessage.Text = "画像として保存しました。"
     End Sub
@@ -381,8 +392,8 @@ Partial Public Class ATSPfrmWeAutoShape
                 p_fendaNixFont.AddAttribute("name", FontFamily)
             Next
             p_fendaNixFont.Save()
-            fntfrm.Dispose()
         End If
+        fntfrm.Dispose()
     End Sub
 
 #Region "製品アクティベーション"
@@ -459,6 +470,11 @@ Partial Public Class ATSPfrmWeAutoShape
             retData.Code = -1
             Return retData
         End If
+        Dim ret As evnobexReturns
+        ret = CreatePartsXML()
+        If ret.Code <> evnobexReturns.CODE_SUCCESS Then
+            Return ret
+        End If
         ' Every grid cell is expected to carry a cAutoShapeInfo tag. An empty slot has a Nothing
         ' document, not a Nothing tag.
         If CType(dgvImage.CurrentCell.Tag, cAutoShapeInfo).xmlDocAutoShape IsNot Nothing Then
@@ -466,16 +482,11 @@ Partial Public Class ATSPfrmWeAutoShape
                 retData.Code = -1
                 Return retData
             End If
-            ' The existing shape is removed before the clipboard is read. If the capture then
-            ' fails, the cell stays empty.
+            ' The existing shape is removed only after the clipboard has been read, so a failed
+            ' capture leaves it in place.
             RemoveCurrntCell()
         End If
 
-        Dim ret As evnobexReturns
-        ret = CreatePartsXML()
-        If ret.Code <> evnobexReturns.CODE_SUCCESS Then
-            Return ret
-        End If
         Dim xml As fendaNix = ret.Value
         Dim nRow As Integer = Me.dgvImage.CurrentCell.RowIndex
         Dim nColumn As Integer = Me.dgvImage.CurrentCell.ColumnIndex

@@ -26,10 +26,11 @@ Public Class cAddinUtility
     End Function
 
     ''' <summary>
-    ''' 画像をクリップボードに置く。Mono のクリップボードはビットマップを保持しないので、Office と同じく PNG も置く
+    ''' 画像をクリップボードに置く。Mono のクリップボードはビットマップを保持しないので、Office と同じく PNG も置く。
+    ''' クリップボードには複製を渡すので、呼び出し側は bmp を破棄してよい
     ''' </summary>
     Public Shared Sub SetClipboardImage(ByVal bmp As Bitmap)
-        Dim dobj As New DataObject(DataFormats.Bitmap, bmp)
+        Dim dobj As New DataObject(DataFormats.Bitmap, New Bitmap(bmp))
         Dim png As New IO.MemoryStream()
         bmp.Save(png, Imaging.ImageFormat.Png)
         dobj.SetData("PNG", png)

@@ -121,6 +121,9 @@ Public Class AutoShapeTests
         Assert.Equal("9", PartTypes(Slot(frm, 1)))
 
         ws.Range("C3").Select()
+        ' A cell is no shape: the filled slot is kept, and no replace question is asked.
+        Assert.DoesNotContain("置き換えますか？", AddinHost.Answering(Sub() frm.tsbtnFromClipboard.PerformClick(), Function(f) DialogResult.Yes))
+        Assert.Equal("9", PartTypes(Slot(frm, 1)))
         frm.tsbtnSetClipboard.PerformClick()
         Assert.False(frm.Visible)
         Dim paste = Application.OpenForms.OfType(Of ATSPfrmPasteToSheet).Single()
