@@ -81,25 +81,28 @@ Public Class CLEXfrmPasteToSheet
         ' 列幅・行幅を設定する
         If ckbxNotResize.Checked = False Then
             Globals.ThisAddIn.Application.ScreenUpdating = False
-            xmlE = xmlElmParts.SelectSingleNode("CELL_SIZE[1]")
-            If IsNothing(xmlE) = False Then
-                xmlRowNodes = xmlE.SelectNodes("ROW")
-                xmlColNodes = xmlE.SelectNodes("COL")
-                rngSel = Globals.ThisAddIn.Application.ActiveCell
-                ' The n-th ROW sets the row n-1 below the active cell, e.g. three ROW nodes size
-                ' the active row and the two under it. COL works the same way for columns to the
-                ' right.
-                For i As Integer = 1 To xmlRowNodes.Count
-                    xmlRowOrCOl = xmlRowNodes.Item(i - 1)
-                    ' Rows(1) limits the change to one row, whatever size the offset range has.
-                    rngSel.Offset((i - 1), 0).Rows(1).RowHeight = CDbl(xmlRowOrCOl.GetAttribute("value"))
-                Next
-                For i As Integer = 1 To xmlColNodes.Count
-                    xmlRowOrCOl = xmlColNodes.Item(i - 1)
-                    rngSel.Offset(0, (i - 1)).Columns(1).ColumnWidth = CDbl(xmlRowOrCOl.GetAttribute("value"))
-                Next
+            Try
+                xmlE = xmlElmParts.SelectSingleNode("CELL_SIZE[1]")
+                If IsNothing(xmlE) = False Then
+                    xmlRowNodes = xmlE.SelectNodes("ROW")
+                    xmlColNodes = xmlE.SelectNodes("COL")
+                    rngSel = Globals.ThisAddIn.Application.ActiveCell
+                    ' The n-th ROW sets the row n-1 below the active cell, e.g. three ROW nodes size
+                    ' the active row and the two under it. COL works the same way for columns to the
+                    ' right.
+                    For i As Integer = 1 To xmlRowNodes.Count
+                        xmlRowOrCOl = xmlRowNodes.Item(i - 1)
+                        ' Rows(1) limits the change to one row, whatever size the offset range has.
+                        rngSel.Offset((i - 1), 0).Rows(1).RowHeight = CDbl(xmlRowOrCOl.GetAttribute("value"))
+                    Next
+                    For i As Integer = 1 To xmlColNodes.Count
+                        xmlRowOrCOl = xmlColNodes.Item(i - 1)
+                        rngSel.Offset(0, (i - 1)).Columns(1).ColumnWidth = CDbl(xmlRowOrCOl.GetAttribute("value"))
+                    Next
+                End If
+            Finally
                 Globals.ThisAddIn.Application.ScreenUpdating = True
-            End If
+            End Try
         End If
     End Sub
 
