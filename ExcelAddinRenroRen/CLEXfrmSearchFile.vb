@@ -81,7 +81,14 @@ Public Class CLEXfrmSearchFile
             MsgBox("検索語を入力して下さい", MsgBoxStyle.Exclamation, "oasx検索")
             Exit Sub
         End If
-        Dim rtn As evnobexReturns = Search(Me.txbFolderName.Text, Me.txbTagWord.Text)
+        Dim rtn As evnobexReturns
+        Try
+            rtn = Search(Me.txbFolderName.Text, Me.txbTagWord.Text)
+        Catch ex As Exception When TypeOf ex Is System.IO.IOException OrElse TypeOf ex Is UnauthorizedAccessException
+            Me.tsslMessage.Text = ""
+            MsgBox(ex.Message, MsgBoxStyle.Critical, "oasx検索")
+            Exit Sub
+        End Try
         If rtn.Code <> 0 Then
             MsgBox(rtn.ErrorMessages(0), MsgBoxStyle.Critical, "oasx検索")
             Exit Sub
@@ -138,9 +145,10 @@ Public Class CLEXfrmSearchFile
                             dgvRow.Cells(1).Style.WrapMode = DataGridViewTriState.True
                             dgvRow.Cells(2).Value = strFile
                             dgvRow.Cells(2).Style.WrapMode = DataGridViewTriState.True
-                            ' The row keeps the whole file's document, not the matching
-                            ' Spreadsheet element. Rows from the same file share it.
+                            ' The row keeps the whole file's document, shared by rows from the
+                            ' same file; the name cell keeps the matching Spreadsheet element.
                             dgvRow.Tag = xml.xmlDocument
+                            dgvRow.Cells(1).Tag = elmSpreadsheet
                             Me.dgvSearchResult.Rows.Add(dgvRow)
                             ' This leaves only the tag loop. Each Spreadsheet element with at
                             ' least one matching tag gives one row, so one file can give several
@@ -229,10 +237,8 @@ Public Class CLEXfrmSearchFile
 
 
     Private Sub PasteToSheet()
-        Dim xmldoc As XmlDocument = DirectCast(Me.dgvSearchResult.CurrentRow.Tag, XmlDocument)
-        ' The part pasted is the root's first child, whichever Spreadsheet matched. The cast fails
-        ' if that child is not an element.
-        Dim elmParts As XmlElement = DirectCast(xmldoc.DocumentElement.ChildNodes(0), XmlElement)
+        ' The part pasted is the Spreadsheet element that matched, kept on the name cell.
+        Dim elmParts As XmlElement = DirectCast(Me.dgvSearchResult.CurrentRow.Cells(1).Tag, XmlElement)
         SetClipboardAndTableExec(elmParts)
     End Sub
 

@@ -252,6 +252,12 @@ Public Class ClipExcelTests
         WritePart(Path.Combine(sFolder, "a.ssx"), ws.Range("A1:B2"), "請求書", "請求", "月次")
         WritePart(Path.Combine(sFolder, "sub", "b.ssx"), ws.Range("A1:A1"), "請求一覧", "請求一覧")
         WritePart(Path.Combine(sFolder, "c.ssx"), ws.Range("B1:B1"), "納品書", "納品")
+        ' a.ssx also holds 納品書, before 請求書: the hit pasted is the part that matched.
+        Dim docA As New XmlDocument(), docC As New XmlDocument()
+        docA.Load(Path.Combine(sFolder, "a.ssx"))
+        docC.Load(Path.Combine(sFolder, "c.ssx"))
+        docA.DocumentElement.PrependChild(docA.ImportNode(docC.DocumentElement.FirstChild, True))
+        docA.Save(Path.Combine(sFolder, "a.ssx"))
         File.Delete(WhiteboardFile)
         Dim frm = OpenClipExcel()
         Try
