@@ -188,6 +188,7 @@ Partial Public Class RibbonWe
     Private Sub btnSetHeaderFooter_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnSetHeaderFooter.Click
         Dim dlg As New dlgHeaderFooter()
         dlg.ShowDialog()
+        dlg.Dispose()
     End Sub
 
     Private Sub btnNumber3digit_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles btnFormatNumber3digit.Click
@@ -255,7 +256,7 @@ Partial Public Class RibbonWe
 
     Private Sub RemoveFormatAll(ByVal rngSel As Excel.Range)
         rngSel.Font.Color = System.Drawing.Color.Black
-        rngSel.Interior.Color = Excel.XlColorIndex.xlColorIndexNone
+        rngSel.Interior.ColorIndex = Excel.XlColorIndex.xlColorIndexNone
         Dim x As Excel.Range
         For Each x In rngSel
             x.Borders.Item(Excel.XlBordersIndex.xlEdgeTop).LineStyle = Excel.XlLineStyle.xlLineStyleNone
