@@ -77,9 +77,10 @@ Public Class _frmColorPalette
         Select Case m.Msg
             Case WM_NCHITTEST
                 ' WM_NCHITTEST carries the screen point in LParam, with x in the low 16 bits and y
-                ' in the high 16 bits. Example: 200*65536+300 is screen (300,200), which
-                ' PointToClient turns into form coordinates.
-                Dim pos As Point = Me.PointToClient(New Point(m.LParam.ToInt32 Mod 65536, m.LParam.ToInt32 \ 65536))
+                ' in the high 16 bits, both signed. Example: 200*65536+300 is screen (300,200),
+                ' which PointToClient turns into form coordinates.
+                Dim lParamBytes As Byte() = BitConverter.GetBytes(m.LParam.ToInt64())
+                Dim pos As Point = Me.PointToClient(New Point(BitConverter.ToInt16(lParamBytes, 0), BitConverter.ToInt16(lParamBytes, 2)))
                 If pos.X <= Me.ClientRectangle.Right Then
                     If pos.X >= Me.ClientRectangle.Left Then
                         If pos.Y >= Me.ClientRectangle.Top Then
@@ -132,7 +133,7 @@ Public Class _frmColorPalette
             Me.ptMouse = New Point(e.X, e.Y)
         End If
     End Sub
-    Private Sub frmSheetSelecter_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove, lblTitle.MouseUp
+    Private Sub frmSheetSelecter_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove, lblTitle.MouseMove
         If (e.Button And MouseButtons.Left) = MouseButtons.Left Then
             ' ptMouse is the press point in form coordinates. Moving the form by the pointer's
             ' offset from it keeps that point under the pointer. Example: pressed at (10,5) with
@@ -410,7 +411,7 @@ Public Class _frmColorPalette
         m_bMouseRightClick = False
 
         Dim pbx As PictureBox = CType(sender, PictureBox)
-        Dim excell As Excel.Range = CType(Globals.ThisAddIn.Application.Selection, Excel.Range)
+        Dim excell As Excel.Range = TryCast(Globals.ThisAddIn.Application.Selection, Excel.Range)
         Select Case CType(pbx.Tag, String)
             Case "BaseColor"
                 'カレントカラーへセット
@@ -482,6 +483,7 @@ Public Class _frmColorPalette
                     ' Shift makes this box the new base of the shade scale. Value 16 is the track
                     ' bar's zero offset.
                     pbx.BackColor = m_pbxCurrntColor.BackColor
+                    m_colorDepthBase = pbx.BackColor
 
                     '基点色を設定します
                     trkbDepth.Value = 16
