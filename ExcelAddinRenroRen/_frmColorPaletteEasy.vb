@@ -67,7 +67,7 @@ Public Class _frmColorPaletteEasy
                 ' WM_NCHITTEST packs the screen point as two signed 16-bit words, X low and Y
                 ' high. Reading them as Int16 keeps negative coordinates on monitors left of or
                 ' above the primary, e.g. lParam &HFFF60064 gives X=100, Y=-10.
-                Dim lParamBytes As Byte() = BitConverter.GetBytes(m.LParam.ToInt32())
+                Dim lParamBytes As Byte() = BitConverter.GetBytes(m.LParam.ToInt64())
                 Dim p As Point = Me.PointToClient(New Point(BitConverter.ToInt16(lParamBytes, 0), BitConverter.ToInt16(lParamBytes, 2)))
 
                 If p.X <= Me.ClientRectangle.Right AndAlso p.X >= Me.ClientRectangle.Left AndAlso p.Y >= Me.ClientRectangle.Top AndAlso p.Y <= Me.ClientRectangle.Bottom Then
@@ -135,7 +135,7 @@ Public Class _frmColorPaletteEasy
     End Sub
 
     Private Sub frmSheetSelecter_MouseMove(ByVal sender As System.Object, _
-                                   ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove, lblTitle.MouseUp
+                                   ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseMove, lblTitle.MouseMove
         If (e.Button And System.Windows.Forms.MouseButtons.Left) = System.Windows.Forms.MouseButtons.Left Then
             'マウスボタンが押されたままで移動しているとき 
             Me.Location = New Point(Me.Location.X + e.X - ptMouse.X, Me.Location.Y + e.Y - ptMouse.Y)
