@@ -336,6 +336,7 @@ Public Class _frmColorRange
         Dim lbl As Label
 
         rng = Globals.ThisAddIn.Application.Selection
+        If (e.KeyCode = Keys.Left AndAlso rng.Column = 1) OrElse (e.KeyCode = Keys.Up AndAlso rng.Row = 1) Then Exit Sub
         If (Control.ModifierKeys And Keys.Control) = Keys.Control AndAlso (Control.ModifierKeys And Keys.Shift) = Keys.Shift Then
             Select Case e.KeyCode
                 Case Keys.Left
@@ -351,8 +352,6 @@ Public Class _frmColorRange
                     rng = rng.Offset(0, 1)
                     rng.Select()
                 Case Keys.Up
-                    ' Offset with -1 from the first row or column fails in Excel, so this needs a
-                    ' cell above or to the left.
                     rng = rng.Offset(-1, 0)
                     rng.Select()
                     rng.Borders(Excel.XlBordersIndex.xlEdgeLeft).LineStyle = Excel.XlLineStyle.xlLineStyleNone
@@ -575,7 +574,7 @@ Public Class _frmColorRange
         Dim cl0 As Color
 
         For i = 0 To 9
-            For j = 0 To 2
+            For j = 0 To 5
                 clrExtent = m_arrColorExtent(j, i)
                 If Not DirectCast(clrExtent.ColorLabel.Tag, cBackColorLink).bNothing Then
                     cl0 = Color.FromArgb(clrExtent.nR, clrExtent.nG, clrExtent.nB)
@@ -663,8 +662,8 @@ Public Class _frmColorRange
                     m_nBorderWeight = -4138
             End Select
 
-            frm.Dispose()
         End If
+        frm.Dispose()
     End Sub
 
     Private Sub TabControl1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TabControl1.KeyDown
