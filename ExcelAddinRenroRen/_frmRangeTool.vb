@@ -91,7 +91,8 @@ Public Class _frmRangeTool
                 ' lParam packs the screen position, with x in the low 16 bits and y in the high 16
                 ' bits. Example: 13107300 = 200 × 65536 + 100 gives x = 100 and y = 200, which are
                 ' then turned into client coordinates.
-                Dim p As Point = PointToClient(New Point(CType(m.LParam.ToInt32 Mod 65536, Integer), CType(m.LParam.ToInt32 \ 65536, Integer)))
+                Dim lParamBytes As Byte() = BitConverter.GetBytes(m.LParam.ToInt64())
+                Dim p As Point = PointToClient(New Point(BitConverter.ToInt16(lParamBytes, 0), BitConverter.ToInt16(lParamBytes, 2)))
                 'フォームの内側の時
                 If p.X <= ClientRectangle.Right AndAlso p.X >= ClientRectangle.Left AndAlso p.Y >= ClientRectangle.Top AndAlso p.Y <= ClientRectangle.Bottom Then
                     'ボーダーのサイズや厚さは環境によって違うため、以下の辺りは適当に設定して下さい。
