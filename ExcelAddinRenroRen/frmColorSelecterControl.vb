@@ -506,8 +506,8 @@ Public Class frmColorSelecterControl
                     m_nLineStyle = Excel.XlLineStyle.xlSlantDashDot '点鎖線
                     m_nBorderWeight = Excel.XlBorderWeight.xlMedium   '中
             End Select
-            frmStyle.Dispose()
         End If
+        frmStyle.Dispose()
     End Sub
 
     Private Sub pbxColorFore_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles pbxColorFore.Click
