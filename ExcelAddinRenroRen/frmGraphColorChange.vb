@@ -132,7 +132,7 @@ Public Class frmGraphColorChange
         m_bSrcTransParent = False
         m_bDstTransParent = False
         '先にラベルを追加
-        pbxSrc.BackColor = System.Drawing.Color.Black
+        pbxSrc.BackColor = System.Drawing.Color.FromArgb(0, 0, 0)
         pbxDst.BackColor = System.Drawing.Color.Black
         Dim pbxPallet As PictureBox
         Dim pbxBack As PictureBox
@@ -209,7 +209,7 @@ Public Class frmGraphColorChange
         m_arrColor(2, 5).SetColor(248, 203, 173)
         m_arrColor(3, 5).SetColor(244, 176, 132)
         m_arrColor(4, 5).SetColor(198, 89, 17)
-        m_arrColor(5, 5).SetColor(131, 60, 60)
+        m_arrColor(5, 5).SetColor(131, 60, 12)
 
         m_arrColor(0, 6).SetColor(165, 165, 165)
         m_arrColor(1, 6).SetColor(237, 237, 237)
@@ -308,7 +308,7 @@ Public Class frmGraphColorChange
         m_arrClassicColor(3, 5).SetColor(0, 204, 255)
         m_arrClassicColor(4, 5).SetColor(153, 204, 255)
 
-        m_arrClassicColor(0, 6).SetColor(51, 51, 15)
+        m_arrClassicColor(0, 6).SetColor(51, 51, 153)
         m_arrClassicColor(1, 6).SetColor(102, 102, 153)
         m_arrClassicColor(2, 6).SetColor(128, 0, 128)
         m_arrClassicColor(3, 6).SetColor(153, 51, 102)
