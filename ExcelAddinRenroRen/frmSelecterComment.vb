@@ -118,7 +118,8 @@ Public Class frmSelecterComment
             Case WM_NCHITTEST
                 ' The message packs the screen position as low word X and high word Y. It is
                 ' converted to client coordinates before the band test.
-                Dim pt As Point = Me.PointToClient(New Point(m.LParam.ToInt32() Mod 65536, m.LParam.ToInt32() \ 65536))
+                Dim lParamBytes As Byte() = BitConverter.GetBytes(m.LParam.ToInt64())
+                Dim pt As Point = Me.PointToClient(New Point(BitConverter.ToInt16(lParamBytes, 0), BitConverter.ToInt16(lParamBytes, 2)))
                 If pt.X <= Me.ClientRectangle.Right AndAlso pt.X >= Me.ClientRectangle.Left AndAlso pt.Y >= Me.ClientRectangle.Top AndAlso pt.Y <= Me.ClientRectangle.Bottom Then
                     If pt.X < Me.ClientRectangle.Left + 5 Then
                         If pt.Y < Me.ClientRectangle.Top + 5 Then ' 左上 
