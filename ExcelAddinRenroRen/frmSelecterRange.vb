@@ -74,7 +74,8 @@ Public Class frmSelecterRange
                 ' WM_NCHITTEST carries the screen position packed in LParam, X in the low 16 bits
                 ' and Y in the high 16 bits; it is converted to client coordinates before the edge
                 ' tests.
-                FormLocation = Me.PointToClient(New System.Drawing.Point(m.LParam.ToInt32 Mod 65536, m.LParam.ToInt32 \ 65536))
+                Dim lParamBytes As Byte() = BitConverter.GetBytes(m.LParam.ToInt64())
+                FormLocation = Me.PointToClient(New System.Drawing.Point(BitConverter.ToInt16(lParamBytes, 0), BitConverter.ToInt16(lParamBytes, 2)))
                 If FormLocation.X <= Me.ClientRectangle.Right AndAlso _
                         FormLocation.X >= Me.ClientRectangle.Left AndAlso _
                         FormLocation.Y >= Me.ClientRectangle.Top AndAlso _
@@ -272,7 +273,7 @@ Public Class frmSelecterRange
         ' The original comes before the appended copy, so removing it does not shift the copy's
         ' index.
         Me.dgvRanges.Rows.Add(drgrCurrentNew)
-        Me.dgvRanges.Rows(Me.dgvRanges.RowCount - 1).Cells(0).Selected = True
+        Me.dgvRanges.CurrentCell = Me.dgvRanges.Rows(Me.dgvRanges.RowCount - 1).Cells(0)
         ' 現在行を削除
         Me.dgvRanges.Rows.RemoveAt(nCurrent)
     End Sub
@@ -305,7 +306,11 @@ Public Class frmSelecterRange
     Private Sub tsbtnReNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsbtnReNew.Click
         Dim wbActive As Microsoft.Office.Interop.Excel.Workbook
         wbActive = Me.lblBook.Tag
-        Me.BuildRangeNameList(wbActive)
+        Try
+            Me.BuildRangeNameList(wbActive)
+        Catch ex As System.Exception
+            MsgBox("ワークブックがありません。", MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "コメントセル選択")
+        End Try
     End Sub
     ''' <summary>
     ''' 範囲名一覧転記処理
