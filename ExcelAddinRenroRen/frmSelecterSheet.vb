@@ -69,8 +69,9 @@ Public Class frmSelecterSheet
                 'マウスの位置が、リサイズする場所かチェック
 
                 'マウスの座標をクライアント座標に変換
+                Dim lParamBytes As Byte() = BitConverter.GetBytes(m.LParam.ToInt64())
                 Dim p As System.Drawing.Point = _
-                    Me.PointToClient(New System.Drawing.Point(m.LParam.ToInt32 Mod 65536, m.LParam.ToInt32 \ 65536))
+                    Me.PointToClient(New System.Drawing.Point(BitConverter.ToInt16(lParamBytes, 0), BitConverter.ToInt16(lParamBytes, 2)))
 
                 If p.X <= Me.ClientRectangle.Right AndAlso p.X >= Me.ClientRectangle.Left AndAlso _
                 p.Y >= Me.ClientRectangle.Top AndAlso p.Y <= Me.ClientRectangle.Bottom Then
@@ -326,7 +327,7 @@ DEF:
             ' The copy goes to the end and the original is then removed from its old index, which
             ' the append leaves unchanged.
             dgvSheets.Rows.Add(newRow)
-            dgvSheets.Rows(dgvSheets.RowCount - 1).Cells(0).Selected = True
+            dgvSheets.CurrentCell = dgvSheets.Rows(dgvSheets.RowCount - 1).Cells(0)
             dgvSheets.Rows.RemoveAt(currentRow)
         End If
     End Sub
