@@ -249,10 +249,13 @@ Public Class frmWeControl
                     ' False overwrites the file. It always holds the Base64 text of the whole
                     ' encrypted library, not just the new part.
                     oStreamW = New StreamWriter(m_sWhiteboardFileExcel, False, Encoding.GetEncoding("shift_jis"))
-                    oStreamW.Write(evnobexCry.EncryptedSourceBase64)
-                    oStreamW.Close()
+                    Using oStreamW
+                        oStreamW.Write(evnobexCry.EncryptedSourceBase64)
+                        oStreamW.Close()
+                    End Using
                 Catch ex As Exception
-
+                    MsgBox("ホワイトボードファイルに書き込めませんでした。", MsgBoxStyle.Critical, "シート部品登録")
+                    Exit Sub
                 End Try
             End If
 
@@ -427,10 +430,13 @@ Public Class frmWeControl
             If evnobexCry.Result.Code = 0 Then
                 Try
                     oStreamW = New StreamWriter(m_sWhiteboardFileAutoShape, False, Encoding.GetEncoding("shift_jis"))
-                    oStreamW.Write(evnobexCry.EncryptedSourceBase64)
-                    oStreamW.Close()
+                    Using oStreamW
+                        oStreamW.Write(evnobexCry.EncryptedSourceBase64)
+                        oStreamW.Close()
+                    End Using
                 Catch ex As Exception
-
+                    MsgBox("ホワイトボードファイルに書き込めませんでした。", MsgBoxStyle.Critical, "図形部品登録")
+                    Exit Sub
                 End Try
             End If
 
