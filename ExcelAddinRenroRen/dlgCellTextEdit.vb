@@ -69,10 +69,11 @@ Public Class dlgCellTextEdit
             ' inside the client area. Windows then resizes the form as if the cursor were over a
             ' frame edge.
             Case WM_NCHITTEST                 'これが無いとサイズ変更ができない
-                ' LParam carries the screen x in its low 16 bits and y in its high 16 bits. For
-                ' example, 13107300 (0x00C80064) splits into x = 100 and y = 200 before conversion
-                ' to client coordinates.
-                Dim pt As Point = PointToClient(New Point(m.LParam.ToInt32 Mod 65536, m.LParam.ToInt32 \ 65536))
+                ' LParam carries the screen x in its low 16 bits and y in its high 16 bits, both
+                ' signed. For example, 13107300 (0x00C80064) splits into x = 100 and y = 200
+                ' before conversion to client coordinates.
+                Dim lParamBytes As Byte() = BitConverter.GetBytes(m.LParam.ToInt64())
+                Dim pt As Point = PointToClient(New Point(BitConverter.ToInt16(lParamBytes, 0), BitConverter.ToInt16(lParamBytes, 2)))
                 If pt.X <= ClientRectangle.Right AndAlso pt.X >= ClientRectangle.Left Then
                     If pt.Y >= ClientRectangle.Top AndAlso pt.Y <= ClientRectangle.Bottom Then
                         ' Corners are tested before plain edges, so a point within 5 pixels of two

@@ -68,12 +68,13 @@ Public Class frmSelecterData
 
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
         Select Case m.Msg
-            ' LParam packs screen coordinates with X in the low word and Y in the high word. For
-            ' example, X=300, Y=200 gives 13107500; Mod 65536 yields 300 and \ 65536 yields 200.
+            ' LParam packs screen coordinates with X in the low word and Y in the high word, both
+            ' signed. For example, X=300, Y=200 gives 13107500.
             Case WM_NCHITTEST
                 'lParamの下位ワードを捕捉
                 'lParamの上位ワードを捕捉
-                Dim pos As Point = Me.PointToClient(New Point(m.LParam.ToInt32 Mod 65536, m.LParam.ToInt32 \ 65536))
+                Dim lParamBytes As Byte() = BitConverter.GetBytes(m.LParam.ToInt64())
+                Dim pos As Point = Me.PointToClient(New Point(BitConverter.ToInt16(lParamBytes, 0), BitConverter.ToInt16(lParamBytes, 2)))
 
                 ' The form has no native border, so points within 5 pixels of a client edge report
                 ' border codes to let the user resize it. Corners are tested before plain edges so
