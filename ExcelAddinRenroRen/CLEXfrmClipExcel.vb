@@ -156,9 +156,10 @@ Public Class CLEXfrmClipExcel
         welleTra.Encrypt(sXml)
         If welleTra.Result.Code = 0 Then
             Try
-                Dim sWriter As New StreamWriter(m_sWhiteboardFile, False, System.Text.Encoding.GetEncoding("shift_jis"))
-                sWriter.Write(welleTra.EncryptedSourceBase64)
-                sWriter.Close()
+                Using sWriter As New StreamWriter(m_sWhiteboardFile, False, System.Text.Encoding.GetEncoding("shift_jis"))
+                    sWriter.Write(welleTra.EncryptedSourceBase64)
+                    sWriter.Close()
+                End Using
             Catch ex As Exception
             End Try
         End If
