@@ -107,9 +107,6 @@ Partial Public Class ATSPfrmWeAutoShape
                 Continue For
             End If
             Dim imgBase As Image = ret.Value
-            ret = ImageToCellImage(imgBase, THUMBNAIL_WIDTH, THUMBNAIL_WIDTH)
-            Dim imgDisp As Bitmap = ret.Value
-            If imgDisp IsNot Nothing Then imgDisp.Dispose()
             ' Position comes from nCount, which only advances for drawn files, so skipped files
             ' leave no gap. For example, the eighth drawn image (nCount = 7) lands in row 1,
             ' column 2, at x = 4 + 2 * 68 = 140 and y = 4 + 68 = 72.
