@@ -137,6 +137,9 @@ Public Class frmSelecterData
                 ' included, are stored as text.
                 sVal = cell.Value2
             End If
+            ' A header repeated in the row is kept as a blank header, since a table holds each
+            ' column name once.
+            If m_dtSource.Columns.Contains(sVal) Then sVal = ""
             m_dtResult.Columns.Add(sVal)
             m_dtSource.Columns.Add(sVal)
             If sVal.Length > 0 Then
@@ -166,8 +169,9 @@ Public Class frmSelecterData
             cbxKeyColumn.SelectedIndex = 0
         End If
         ' This must follow the key column selection, which fills cbxKeyword with "[全て]" at index
-        ' 0. Selecting it then loads all rows into the grid.
-        cbxKeyword.SelectedIndex = 0
+        ' 0. Selecting it then loads all rows into the grid. An empty header row gives no key
+        ' column, and cbxKeyword stays empty.
+        If cbxKeyword.Items.Count > 0 Then cbxKeyword.SelectedIndex = 0
         cAddinUtility.LocateCenter(Me)
     End Sub
 

@@ -152,6 +152,32 @@ Public Class ToolWindowRuleTests
     End Sub
 
     <Fact>
+    Public Sub DataSelecter_OpensWithARepeatedHeaderAndWithAnEmptyHeaderRow()
+        Dim ws = AddinHost.NewSheet()
+        ws.Range("A1:B2").Value2 = New Object(,) {{"市", "市"}, {"東京", "大阪"}}
+        ws.Range("A1:B2").Select()
+        AddinHost.Click(AddinHost.Ribbon.btnDataSelecter)
+        Dim frm = OpenWindow(Of frmSelecterData)()
+        Try
+            Assert.Equal({"市"}, frm.cbxKeyColumn.Items.Cast(Of Object).Select(Function(o) CStr(o)).ToArray())
+            Assert.Equal({"東京", "大阪"}, {CStr(frm.dgvItem.Rows(0).Cells(0).Value), CStr(frm.dgvItem.Rows(0).Cells(1).Value)})
+        Finally
+            ClickOn(frm.pbxClose)
+        End Try
+
+        ws.Range("A1:B1").Value2 = Nothing
+        ws.Range("A1:B2").Select()
+        AddinHost.Click(AddinHost.Ribbon.btnDataSelecter)
+        frm = OpenWindow(Of frmSelecterData)()
+        Try
+            Assert.Equal(2, frm.dgvItem.Columns.Count)
+            Assert.Empty(frm.cbxKeyColumn.Items)
+        Finally
+            ClickOn(frm.pbxClose)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SameWidthAndHeight_RefuseWholeRowsAndWholeColumns()
         Dim ws = AddinHost.NewSheet()
         ws.Range("2:3").Select()
