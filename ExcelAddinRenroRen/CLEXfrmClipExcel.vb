@@ -592,9 +592,8 @@ lblEnd:
         xmlElmSpreadsheet.SetAttribute("name", sPartsName)
         xmlElmSpreadsheet.SetAttribute("notice", sNotice)
         Dim xmlElmList As XmlNodeList = xmlElmSpreadsheet.SelectNodes("Tag")
-        Dim xmlElmTag As XmlElement
-        For Each xmlElmTag In xmlElmList
-            xmlElmSpreadsheet.RemoveChild(xmlElmTag)
+        For iOld As Integer = xmlElmList.Count - 1 To 0 Step -1
+            xmlElmSpreadsheet.RemoveChild(xmlElmList(iOld))
         Next
         ' タグノードの作成。
         Dim nTagIndex As Integer = 0
